@@ -1,0 +1,5 @@
+''' <summary>
+''' Partial half of the designer class; all cells and layout live there.
+''' </summary>
+Public Class Template_F0322MH
+End Class
