@@ -507,11 +507,11 @@ PassGuidMsg:
         If e.KeyCode = Keys.Enter Then
             ' Enter moves focus to the hidden dummy, whose Enter handler copies the date and sends
             ' focus on, so txtSDate has been left before the copy runs.
-            Me.ActiveControl = txtNorrotraDummy
+            Me.ActiveControl = txtKaiseiDummy
         End If
     End Sub
 
-    Private Sub txtNorrotraDummy_Enter(sender As Object, e As EventArgs) Handles txtNorrotraDummy.Enter
+    Private Sub txtNorrotraDummy_Enter(sender As Object, e As EventArgs) Handles txtKaiseiDummy.Enter
         If gbln開成商事 Then
             txtDDate.Text = txtSDate.Text
         End If
