@@ -398,8 +398,8 @@ Partial Public Class frmH0322MH
             '13 発注書作成
             mblnFkeyUse(12) = False
             mblnFkeyUse(13) = True
-            '17 全解除
-            mblnFkeyUse(17) = False
+            '17 設定
+            mblnFkeyUse(17) = True
             mblnFkeyUse(5) = False
 
             ' The flags take effect only when they are pushed to the panel here, so they must be

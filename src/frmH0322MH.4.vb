@@ -125,12 +125,11 @@ Partial Public Class frmH0322MH
 
             Case Keys.Add, Keys.Oemplus    '+キー
                 intRow = DirectCast(Me.mrsMeisai.CurrentRow, GrapeCity.Win.MultiRow.Section).Index
-                ovj = DirectCast(sender, System.Windows.Forms.NumericUpDown).Value
                 ' The + key copies the row above only on the JAN cell, not on the first row, and
                 ' only while this row's quantity and the typed JAN are both 0. The copied row then
                 ' has its quantity and JAN cleared, so one has to be entered again.
                 If Me.mrsMeisai.CurrentCell.Name = "JAN" AndAlso intRow > 0 AndAlso gudtMeisai(intRow + 1).decKOSU = 0 AndAlso _
-                    CLng(ovj) = 0 Then
+                    CLng(DirectCast(sender, System.Windows.Forms.NumericUpDown).Value) = 0 Then
                     '上の行の内容をコピーする。
                     gudtMeisai(intRow + 1) = gudtMeisai(intRow)
                     '値を消す

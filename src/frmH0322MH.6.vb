@@ -308,7 +308,7 @@ Partial Public Class frmH0322MH
                 .mintSIIRE = gobjHACY.mudtKey.intSIIRE
                 .mintDENP = gobjHACY.mudtKey.intDENP
                 .mintSEQ = .mintDENP
-                .mintGYO = gudtMeisai(intIndex).intGYO
+                .mintGYO = gudtMeisai(intIndex).intHGyo
                 .mintMGYO = 0
             End With
         Else

@@ -106,7 +106,7 @@ Namespace FrmMT2_SYOHN_GET
 
         Private Sub btnSearch_Click(sender As Object, e As EventArgs) Handles btnSearch.Click
             subList()
-            dgvList.Focus()
+            ActiveControl = dgvList
         End Sub
 
         ''' <summary>The chosen row: the selected one, else the current one.</summary>
@@ -129,10 +129,10 @@ Namespace FrmMT2_SYOHN_GET
         ''' <summary>Enter in the list chooses, in the search box searches; Esc cancels.</summary>
         Protected Overrides Function ProcessCmdKey(ByRef msg As Message, keyData As Keys) As Boolean
             If keyData = Keys.Enter Then
-                If dgvList.ContainsFocus Then
+                If ActiveControl Is dgvList Then
                     subChoose()
                     Return True
-                ElseIf txtSearch.Focused Then
+                ElseIf ActiveControl Is txtSearch Then
                     btnSearch.PerformClick()
                     Return True
                 End If

@@ -366,10 +366,11 @@ Namespace GrapeCity.Win.MultiRow
         Public Sub New()
             mCells = New CellCollection(Me)
         End Sub
-        ''' <summary>行の全セルの背景色にする</summary>
+        ''' <summary>行の全セルの背景色にする（交互行の色より優先）</summary>
         Public WriteOnly Property BackColor As Color
             Set(value As Color)
                 For Each c As Cell In mCells
+                    c.Style.GradientStyle = GradientStyle.Solid
                     c.Style.BackColor = value
                 Next
             End Set

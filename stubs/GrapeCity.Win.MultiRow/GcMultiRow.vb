@@ -37,12 +37,13 @@ Namespace GrapeCity.Win.MultiRow
         Private mEditor As Control              '表示中のエディタ
         Private mSyncText As String = ""        'エディタへ入れた文字列（違えば入力あり）
         Private mValidating As Boolean
+        Private mRefocus As Boolean             '検証が取り消されてグリッドへ戻す途中
         Private mMoveNo As Integer
         Private mReadOnly As Boolean
         Private mScrollBars As ScrollBars
         Private mMouseCell As Cell
         Private ReadOnly mTxt As New TextBox With {.Visible = False, .BorderStyle = BorderStyle.None}
-        Private ReadOnly mNum As New NumericUpDown With {.Visible = False, .BorderStyle = BorderStyle.None}
+        Private ReadOnly mNum As New clsNum With {.Visible = False, .BorderStyle = BorderStyle.None}
         Private ReadOnly mHead As New clsPanel With {.Dock = DockStyle.Top, .Height = 0}
         Private ReadOnly mBody As New Panel With {.Dock = DockStyle.Fill, .BackColor = SystemColors.AppWorkspace}
         Private ReadOnly mCanvas As New clsPanel With {.BackColor = SystemColors.AppWorkspace}
@@ -62,9 +63,6 @@ Namespace GrapeCity.Win.MultiRow
             AddHandler mBody.Scroll, Sub() mHead.Invalidate()
             AddHandler mTxt.KeyDown, AddressOf subEditorKeyDown
             AddHandler mNum.KeyDown, AddressOf subEditorKeyDown
-            For Each c As Control In mNum.Controls      'スピンボタンは出さない（ShowSpinButton = NotShown）
-                If Not TypeOf c Is TextBoxBase Then c.Visible = False
-            Next
         End Sub
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
@@ -300,7 +298,7 @@ Namespace GrapeCity.Win.MultiRow
                 Return
             End If
             If mEditCell Is mCur Then
-                If ContainsFocus Then mEditor.Focus()
+                If ContainsFocus AndAlso Not mEditor.Focused Then mEditor.Focus() : subSelectAll()
                 Return
             End If
             Dim st As CellStyle = mCur.Style
@@ -344,7 +342,11 @@ Namespace GrapeCity.Win.MultiRow
             ed.Text = ""                    'NumericUpDown: 次の入力で Value が文字列に追随するように
             ed.Text = mEditCell.fncText()
             mSyncText = ed.Text
-            If ed Is mTxt Then mTxt.SelectAll() Else mNum.Select(0, mSyncText.Length)
+            subSelectAll()
+        End Sub
+
+        Private Sub subSelectAll()
+            If mEditor Is mTxt Then mTxt.SelectAll() Else mNum.Select(0, mNum.Text.Length)
         End Sub
 
         Private Sub subHideEditor()
@@ -414,10 +416,15 @@ Namespace GrapeCity.Win.MultiRow
             If mCur Is Nothing Then fncMoveFirst() Else subBeginEdit()
         End Sub
 
-        ''' <summary>グリッドを離れる時も現在セルを検証・確定する</summary>
-        Protected Overrides Sub OnValidating(e As CancelEventArgs)
-            MyBase.OnValidating(e)
-            If Not fncLeave() Then e.Cancel = True
+        ''' <summary>グリッドを離れた時も現在セルを検証・確定する（取り消されたらキャレットのセルへ戻す）</summary>
+        Protected Overrides Sub OnLeave(e As EventArgs)
+            MyBase.OnLeave(e)
+            If mRefocus OrElse fncLeave() OrElse Not IsHandleCreated Then Return
+            mRefocus = True
+            BeginInvoke(New MethodInvoker(Sub()
+                                              mRefocus = False
+                                              If mEditor Is Nothing Then Focus() Else mEditor.Focus() : subSelectAll()
+                                          End Sub))
         End Sub
 
         Private Sub subMouseDown(sender As Object, e As MouseEventArgs)
@@ -527,6 +534,20 @@ Namespace GrapeCity.Win.MultiRow
         End Sub
 #End Region
 
+    End Class
+
+    ''' <summary>数値エディタ: スピンボタンを出さず、Mono では中の文字欄のダブルクリックを自分の DoubleClick にする</summary>
+    Friend Class clsNum
+        Inherits NumericUpDown
+        Public Sub New()
+            For Each c As Control In Controls
+                If Not TypeOf c Is TextBoxBase Then
+                    c.Visible = False
+                ElseIf Type.GetType("Mono.Runtime") IsNot Nothing Then
+                    AddHandler c.DoubleClick, Sub(s, e) OnDoubleClick(e)
+                End If
+            Next
+        End Sub
     End Class
 
     ''' <summary>ちらつかない描画用パネル</summary>

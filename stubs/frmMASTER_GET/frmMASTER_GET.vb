@@ -173,7 +173,7 @@ Namespace frmMASTER_GET
 
         Private Sub btnSearch_Click(sender As Object, e As EventArgs) Handles btnSearch.Click
             subList()
-            dgvList.Focus()
+            ActiveControl = dgvList
         End Sub
 
         ''' <summary>The chosen row: the selected one, else the current one.</summary>
@@ -197,10 +197,10 @@ Namespace frmMASTER_GET
         ''' <summary>Enter in the list chooses, in the range boxes searches; Esc cancels.</summary>
         Protected Overrides Function ProcessCmdKey(ByRef msg As Message, keyData As Keys) As Boolean
             If keyData = Keys.Enter Then
-                If dgvList.ContainsFocus Then
+                If ActiveControl Is dgvList Then
                     subChoose()
                     Return True
-                ElseIf txtFrom.Focused OrElse txtTo.Focused Then
+                ElseIf ActiveControl Is txtFrom OrElse ActiveControl Is txtTo Then
                     btnSearch.PerformClick()
                     Return True
                 End If

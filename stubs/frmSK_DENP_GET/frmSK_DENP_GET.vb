@@ -145,7 +145,7 @@ Namespace frmSK_DENP_GET
         End Sub
 
         Protected Overrides Function ProcessCmdKey(ByRef msg As Message, keyData As Keys) As Boolean
-            If keyData = Keys.Enter AndAlso dgvList.ContainsFocus Then
+            If keyData = Keys.Enter AndAlso ActiveControl Is dgvList Then
                 subChoose()
                 Return True
             End If

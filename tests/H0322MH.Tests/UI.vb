@@ -109,6 +109,16 @@ Public Module UI
         Idle()
     End Sub
 
+    ''' <summary>Picks an item of a drop-down list, as a mouse pick does.</summary>
+    Public Sub Pick(cbo As ComboBox, intIndex As Integer)
+        Run(Sub()
+                cbo.Focus()
+                cbo.SelectedIndex = intIndex
+                GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(cbo, {EventArgs.Empty})
+            End Sub)
+        Idle()
+    End Sub
+
     ''' <summary>Waits for a message box and returns its text.</summary>
     Public Function Message(Optional intSec As Integer = 10) As String
         Dim frm As Form = Nothing
@@ -124,6 +134,7 @@ Public Module UI
     Public Sub Answer(result As DialogResult)
         Dim frm = Front()
         Run(Sub() frm.DialogResult = result)
+        WaitFor(Function() frm.IsDisposed OrElse Not frm.Visible)
         Idle()
     End Sub
 
