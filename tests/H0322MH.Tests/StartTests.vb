@@ -123,7 +123,9 @@ Public Class StartTests
         Type(Format(Today.AddDays(1 - Today.Day).AddDays(-3), "yyyy/MM/dd"))
         Key(Keys.Enter)
         Assert.Matches("^仕入ロック日 .* ～ .*以外は入力出来ません", Message())
-        Answer(DialogResult.OK)
+        Do
+            Answer(DialogResult.OK)
+        Loop While Message(1) IsNot Nothing
         Assert.Same(Run(Function() mfrm.txtSDate), Focused())
     End Sub
 End Class
