@@ -6,15 +6,21 @@ Imports H0322MH
 Public Module Program
     Public ReadOnly gstrIni As String = Path.Combine(gstrBin, "INI", "共通設定.xml")
 
-    ''' <summary>Opens the main window; strSettings are "element=value" changes of the common settings.</summary>
+    ''' <summary>
+    ''' Opens the main window. strSettings are "Xml...=value" changes of the common settings, or SQL
+    ''' run on the fresh database before the start.
+    ''' </summary>
     Public Function Open(ParamArray strSettings() As String) As frmH0322MH
         Dim xml = XDocument.Load(Path.Combine(gstrRepo, "stubs", "clsCommDB", "INI", "共通設定.xml"))
-        For Each strSet As String In strSettings
+        For Each strSet As String In strSettings.Where(Function(x) x.StartsWith("Xml"))
             xml.Root.Element(strSet.Split("="c)(0)).Value = strSet.Split("="c)(1)
         Next
         xml.Save(gstrIni)
         File.Copy(Path.Combine(gstrRepo, "src", "INI", "H0322MH_仕入入力.xml"), Path.Combine(gstrBin, "INI", "H0322MH_仕入入力.xml"), True)
         Shell("bash stubs/db/start.sh fresh >/dev/null 2>&1")
+        For Each strSet As String In strSettings.Where(Function(x) Not x.StartsWith("Xml"))
+            Sql(strSet)
+        Next
         Dim frm = Run(Function()
                           Dim f As New frmH0322MH
                           f.Show()

@@ -41,6 +41,13 @@ Public Module UI
         mctlUI.Invoke(a)
     End Sub
 
+    ''' <summary>Queues an action that may open a dialog, and lets the UI thread take it.</summary>
+    Public Sub Post(a As Action)
+        subStart()
+        mctlUI.BeginInvoke(a)
+        Idle()
+    End Sub
+
     ''' <summary>Lets the UI thread handle what is queued.</summary>
     Public Sub Idle(Optional intMs As Integer = 150)
         Thread.Sleep(intMs)
@@ -105,8 +112,7 @@ Public Module UI
 
     ''' <summary>Focuses a control, as a click into it would.</summary>
     Public Sub Click(c As Control)
-        Run(Sub() c.Focus())
-        Idle()
+        Post(Sub() c.Focus())
     End Sub
 
     ''' <summary>Picks an item of a drop-down list, as a mouse pick does.</summary>
