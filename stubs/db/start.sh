@@ -8,7 +8,7 @@ set -e
 ROOT=$(cd "$(dirname "$0")/../.." && pwd)
 DATA=$ROOT/.db
 SOCK=$DATA/mysqld.sock
-PORT=3307
+PORT=${DB_PORT:-3307}
 export PATH=$PATH:/usr/sbin:/sbin
 
 # root client over the server's own socket

@@ -15,6 +15,9 @@ Public Module Program
         For Each strSet As String In strSettings.Where(Function(x) x.StartsWith("Xml"))
             xml.Root.Element(strSet.Split("="c)(0)).Value = strSet.Split("="c)(1)
         Next
+        If Environment.GetEnvironmentVariable("DB_PORT") <> "" Then
+            xml.Root.Element("Xmlオラクル").Value = xml.Root.Element("Xmlオラクル").Value.Replace(":3307/", ":" & Environment.GetEnvironmentVariable("DB_PORT") & "/")
+        End If
         xml.Save(gstrIni)
         File.Copy(Path.Combine(gstrRepo, "src", "INI", "H0322MH_仕入入力.xml"), Path.Combine(gstrBin, "INI", "H0322MH_仕入入力.xml"), True)
         Shell("bash stubs/db/start.sh fresh >/dev/null 2>&1")

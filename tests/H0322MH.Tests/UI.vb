@@ -167,6 +167,6 @@ Public Module UI
 
     ''' <summary>Runs SQL on the stand-in database and returns the rows, tab-separated.</summary>
     Public Function Sql(strSQL As String) As String
-        Return Shell("mariadb -N -h127.0.0.1 -P3307 -uh0322mh -ph0322mh H0322MH -e """ & strSQL.Replace("""", "\""") & """")
+        Return Shell("mariadb -N --socket=.db/mysqld.sock -uroot H0322MH -e """ & strSQL.Replace("""", "\""") & """")
     End Function
 End Module
