@@ -139,7 +139,7 @@ Namespace frmMASTER_GET
                     strTable = "SNAME"
                     intSort = If(mintInMasterSub = 3, intDispSort_1303, If(mintInMasterSub = 6, intDispSort_1306, If(mintInMasterSub = 8, intDispSort_1308, 0)))
                 Case Else
-                    Throw New NotImplementedException("issue 5")
+                    Throw New ArgumentOutOfRangeException("mintInMaster")
             End Select
             Dim strCD As String = If(strTable = "SNAME", "SUB", "CD")
             Dim strSQL As String = "SELECT " & strCD & " AS CD, NM FROM " & strTable & " WHERE KAISYA = :KAISYA"
