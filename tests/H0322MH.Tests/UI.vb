@@ -154,6 +154,25 @@ Public Module UI
         Return frm
     End Function
 
+    ''' <summary>
+    ''' Picks the row of the dialog's list whose first column holds strValue and presses its OK, as a
+    ''' person does, then waits for the dialog to close.
+    ''' </summary>
+    Public Sub Choose(frm As Form, strValue As String)
+        Dim btn = Run(Function()
+                          Dim dgv = fncAll(frm).OfType(Of DataGridView).First()
+                          dgv.CurrentCell = dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = strValue).Cells(0)
+                          Return fncAll(frm).OfType(Of Button).First(Function(b) b.Text = "OK")
+                      End Function)
+        Post(Sub() btn.PerformClick())
+        WaitFor(Function() frm.IsDisposed OrElse Not frm.Visible)
+        Idle()
+    End Sub
+
+    Private Function fncAll(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(fncAll(x)))
+    End Function
+
     ''' <summary>Runs a bash command from the repository root and returns what it printed.</summary>
     Public Function Shell(strCmd As String) As String
         Dim psi As New ProcessStartInfo("bash", "-c """ & strCmd.Replace("""", "\""") & """") With {
