@@ -14,7 +14,7 @@ Public Class frmH0322MH_設定
 
     Public Sub New()
         Me.Text = "画面定義の設定"
-        Me.StartPosition = FormStartPosition.CenterParent
+        Me.StartPosition = FormStartPosition.CenterScreen
         Me.ClientSize = New Size(860, 360)
         With dgv項目
             .SetBounds(8, 8, 844, 306)
@@ -23,6 +23,11 @@ Public Class frmH0322MH_設定
             .RowHeadersVisible = False
             For Each str As String In {"項目", "名称", "レベル", "初期値", "配置", "タブ", "フォーカス", "既定値", "ガイド"}
                 .Columns.Add(str, str)
+            Next
+            ' The short columns are narrow, so the guide text, the longest, can be read in the rest.
+            Dim intWidth() As Integer = {76, 84, 52, 52, 52, 52, 70, 64}
+            For i As Integer = 0 To intWidth.Length - 1
+                .Columns(i).Width = intWidth(i)
             Next
             .Columns(0).ReadOnly = True
             .Columns(8).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
