@@ -410,6 +410,13 @@ Namespace GrapeCity.Win.MultiRow
             End If
         End Sub
 
+        ''' <summary>コードからのフォーカス: Focus だけでは入らない時も、現在セル（無ければ先頭セル）へ入る</summary>
+        Public Shadows Function Focus() As Boolean
+            MyBase.Focus()
+            If mCur Is Nothing Then fncMoveFirst() Else subBeginEdit()
+            Return ContainsFocus
+        End Function
+
         ''' <summary>外からフォーカスが来た: 現在セルが無ければ先頭セルへ、あれば編集を続ける</summary>
         Protected Overrides Sub OnEnter(e As EventArgs)
             MyBase.OnEnter(e)

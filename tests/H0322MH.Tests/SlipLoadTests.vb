@@ -71,6 +71,9 @@ Public Class SlipLoadTests
         Assert.Equal("100", Run(Function() mfrm.txtSiire.Text))
         Assert.False(Run(Function() mfrm.txtSiire.Enabled OrElse mfrm.txtH_Denp.Enabled))
         Assert.Same(Run(Function() mfrm.txtSDate), Focused())
+        Click(mfrm.txtDenp) : Key(Keys.Enter)
+        Assert.Same(Run(Function() mfrm.mrsMeisai), Run(Function() mfrm.ActiveControl))
+        Assert.Equal(10D, CDec(Value(mfrm, 0, "KOSU")))
     End Sub
 
     ''' <summary>New mode lists order slips (order 5001: 10 left on line 1), change mode purchase slips.</summary>
