@@ -65,6 +65,19 @@ Public Class GridTests
     End Sub
 
     <Fact>
+    Public Sub CmButton_KeepsTheCommentCodesChosenInItsDialog()
+        StartSlip(mfrm)
+        Enter("4901234567894")
+        GoCell(mfrm, 0, "CM") : Key(Keys.Space)
+        Dim dlg = Dialog(Of frmCM)()
+        Click(dlg.txtCM1) : Type("1")
+        Post(Sub() dlg.btnOK.PerformClick())
+        Assert.True(WaitFor(Function() Not dlg.Visible))
+        Assert.Equal(1, Run(Function() gudtMeisai(1).intCM1))
+        Assert.Equal("CM1:セール", Run(Function() mfrm.mrsMeisai(0, "CM").ToolTipText))
+    End Sub
+
+    <Fact>
     Public Sub TaxAndSlipTotal_FollowATaxKubn1SupplierAndFreight()
         StartSlip(mfrm, "300")
         HandLine(mfrm, 0, "5", "3", "1000")
