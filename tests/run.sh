@@ -15,6 +15,7 @@ bash stubs/db/start.sh fresh
 dotnet build tests/H0322MH.Tests/H0322MH.Tests.vbproj -nologo -v q
 out=tests/H0322MH.Tests/bin/Debug
 
+rm -f "$out/results.xml"
 set +e
 (cd "$out" && MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" \
   mono xunit.console.exe H0322MH.Tests.dll -noshadow -parallel none -xml results.xml) | tee /tmp/h0322mh-tests.log

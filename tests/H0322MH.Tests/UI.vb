@@ -29,6 +29,12 @@ Public Module UI
         thr.SetApartmentState(ApartmentState.STA)
         thr.Start()
         evt.WaitOne()
+        ' The UI thread ends its message loop itself before the test domain goes, rather than being
+        ' aborted in the middle of a paint.
+        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub()
+                                                             mctlUI.BeginInvoke(New Action(AddressOf Application.ExitThread))
+                                                             thr.Join(5000)
+                                                         End Sub
     End Sub
 
     Public Function Run(Of T)(f As Func(Of T)) As T
