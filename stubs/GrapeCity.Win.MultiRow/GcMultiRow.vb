@@ -355,7 +355,7 @@ Namespace GrapeCity.Win.MultiRow
             Dim blnFocus As Boolean = mEditor.ContainsFocus
             mEditor.Visible = False
             mEditor = Nothing
-            If blnFocus Then Focus()
+            If blnFocus Then MyBase.Focus()
         End Sub
 
         ''' <summary>セルの値や色が変わった: 編集中のセルならエディタへ写し、再描画する</summary>
@@ -423,10 +423,13 @@ Namespace GrapeCity.Win.MultiRow
             If mCur Is Nothing Then fncMoveFirst() Else subBeginEdit()
         End Sub
 
-        ''' <summary>グリッドを離れた時も現在セルを検証・確定する（取り消されたらキャレットのセルへ戻す）</summary>
+        ''' <summary>グリッドを離れた時も現在セルを検証・確定してエディタを閉じる（クリックで戻るとセルから入り直して全選択。取り消されたらキャレットのセルへ戻す）</summary>
         Protected Overrides Sub OnLeave(e As EventArgs)
             MyBase.OnLeave(e)
-            If mRefocus OrElse fncLeave() OrElse Not IsHandleCreated Then Return
+            If mRefocus Then Return
+            Dim blnOK As Boolean = fncLeave()
+            If Not IsHandleCreated Then Return
+            If blnOK Then BeginInvoke(New MethodInvoker(Sub() If Not ContainsFocus Then subHideEditor())) : Return
             mRefocus = True
             BeginInvoke(New MethodInvoker(Sub()
                                               mRefocus = False

@@ -18,7 +18,7 @@ Namespace frmSK_DENP_GET
         Public gintInMode As Integer          ' 1 = single search (the only mode)
         Public gintInDenpNo As Integer
         Public gintInIKaisya As Integer
-        Public gintIn区分 As Integer          ' purchase slips only: order slips are all division 1
+        Public gintIn区分 As Integer
         Public gintIn処理日付 As Integer
         Public gintIn伝票日付 As Integer      ' purchase slips only: order lines have no slip date
         Public gintIn店舗 As Integer
@@ -86,9 +86,9 @@ Namespace frmSK_DENP_GET
                 strSQL = "SELECT A.S_DATE, A.TENPO, A.KUBN, A.SIIRE, D.NM, A.DDATE, A.DENP, A.SEQ, A.TKOSU AS KOSU" &
                          " FROM SITZT A LEFT JOIN SIIRE D ON D.KAISYA = A.KAISYA AND D.CD = A.SIIRE" &
                          " WHERE A.KAISYA = :KAISYA AND A.DELDATE = 0"
-                If gintIn区分 > 0 Then strSQL &= " AND A.KUBN = :KUBN"
                 If gintIn伝票日付 > 0 Then strSQL &= " AND A.DDATE = :DDATE"
             End If
+            If gintIn区分 > 0 Then strSQL &= " AND A.KUBN = :KUBN"
             If gintIn処理日付 > 0 Then strSQL &= " AND A.S_DATE = :S_DATE"
             If gintIn店舗 > 0 Then strSQL &= " AND A.TENPO = :TENPO"
             If gintIn仕入先 > 0 Then strSQL &= " AND A.SIIRE = :SIIRE"
@@ -102,7 +102,7 @@ Namespace frmSK_DENP_GET
             Try
                 Using cmd As New OracleCommand(strSQL, mcnnMate)
                     cmd.Parameters.Add("KAISYA", gintInIKaisya)
-                    If gintInDenpNo <> 33 AndAlso gintIn区分 > 0 Then cmd.Parameters.Add("KUBN", gintIn区分)
+                    If gintIn区分 > 0 Then cmd.Parameters.Add("KUBN", gintIn区分)
                     If gintInDenpNo <> 33 AndAlso gintIn伝票日付 > 0 Then cmd.Parameters.Add("DDATE", gintIn伝票日付)
                     If gintIn処理日付 > 0 Then cmd.Parameters.Add("S_DATE", gintIn処理日付)
                     If gintIn店舗 > 0 Then cmd.Parameters.Add("TENPO", gintIn店舗)

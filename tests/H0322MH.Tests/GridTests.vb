@@ -29,6 +29,17 @@ Public Class GridTests
     End Sub
 
     <Fact>
+    Public Sub F3_FromAGridCell_ClearsTheGridAndTheFormStays()
+        StartSlip(mfrm)
+        Enter("4901234567894") : Enter("2")
+        Key(Keys.F3)
+        Assert.Equal(0, Run(Function() mfrm.mrsMeisai.RowCount))
+        Assert.Equal("0", Run(Function() mfrm.lblTkosu.Text))
+        Idle()
+        Assert.True(Run(Function() mfrm.Visible AndAlso Not mfrm.IsDisposed))
+    End Sub
+
+    <Fact>
     Public Sub KnownJan_FillsItsLineAndAQuantityAddsARow()
         StartSlip(mfrm)
         Enter("4901234567894")

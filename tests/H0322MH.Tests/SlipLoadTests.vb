@@ -101,6 +101,15 @@ Public Class SlipLoadTests
         Assert.False(Run(Function() mfrm.txtSiire.Enabled))
     End Sub
 
+    <Fact>
+    Public Sub F11_OnAReturnScreen_ListsNoOrderSlipOfDivision1()
+        mfrm = Open()
+        Pick(mfrm.cboKUBUN, 1)
+        Key(Keys.F11)
+        Dim dlg = Dialog(Of frmSK_DENP_GET.mFrmSK_DENP_GET)()
+        Assert.Equal(0, Run(Function() DirectCast(dlg.Controls.Find("dgvList", True)(0), DataGridView).RowCount))
+    End Sub
+
     ''' <summary>Issue 6 item 6: order lines look up their tag under their order line number.</summary>
     <Fact>
     Public Sub OrderSlip_ShowsTheTagOfEachOrderLine()
