@@ -4,13 +4,14 @@
 set -eu
 cd "$(dirname "$0")/.."
 need=""
-for p in mono-devel libmono-system-windows-forms4.0-cil xvfb mariadb-server locales; do
+for p in mono-devel libmono-system-windows-forms4.0-cil xvfb mariadb-server locales fonts-ipafont-gothic; do
   dpkg -s "$p" >/dev/null 2>&1 || need="$need $p"
 done
 if [ -n "$need" ]; then
   apt-get update -qq && DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $need >/dev/null
 fi
 . stubs/locale.sh
+export FONTCONFIG_FILE=$PWD/stubs/fonts.conf
 bash stubs/db/start.sh fresh
 dotnet build tests/H0322MH.Tests/H0322MH.Tests.vbproj -nologo -v q
 out=tests/H0322MH.Tests/bin/Debug

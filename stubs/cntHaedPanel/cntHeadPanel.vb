@@ -28,14 +28,14 @@ Namespace cntHaedPanel
             mlblName(2).SetBounds(900, 12, 104, 20)
             mlblName(1).Font = New Font("ＭＳ ゴシック", 9.0!)
             mlblName(2).Font = mlblName(1).Font
-            '店舗・端末・担当者（下段：見出しと値）
-            mlblName(3).SetBounds(12, 58, 84, 28)
-            mlblName(4).SetBounds(96, 58, 64, 28)
-            mlblName(5).SetBounds(184, 58, 84, 28)
-            mlblName(6).SetBounds(268, 58, 48, 28)
-            mlblName(7).SetBounds(340, 58, 68, 28)
-            mlblName(8).SetBounds(408, 58, 64, 28)
-            mlblName(9).SetBounds(476, 58, 240, 28)
+            '店舗・端末・担当者（下段：見出しと値）。x 264 より左はフォームのプリンター名と処理区分が重なる
+            mlblName(3).SetBounds(268, 58, 84, 28)
+            mlblName(4).SetBounds(352, 58, 64, 28)
+            mlblName(5).SetBounds(440, 58, 84, 28)
+            mlblName(6).SetBounds(524, 58, 48, 28)
+            mlblName(7).SetBounds(596, 58, 68, 28)
+            mlblName(8).SetBounds(664, 58, 64, 28)
+            mlblName(9).SetBounds(732, 58, 240, 28)
             For Each intI In {4, 6, 8, 9}
                 mlblName(intI).BackColor = Color.White
                 mlblName(intI).BorderStyle = BorderStyle.FixedSingle
