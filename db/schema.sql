@@ -109,6 +109,7 @@ CREATE TABLE SYOHN (                      -- product master, clsSYOHN + own SQL 
   KIKAKCD5  INT           NOT NULL DEFAULT 0,
   KIKAKCD6  INT           NOT NULL DEFAULT 0,
   HINKUBN1  INT           NOT NULL DEFAULT 0, -- mintHINKUBN1
+  HINKUBN2  INT           NOT NULL DEFAULT 0, -- mintHINKUBN2
   GENKA     INT           NOT NULL DEFAULT 0, -- mintGENKA
   PRES      INT           NOT NULL DEFAULT 0, -- mintPRES
   SSDATE    INT           NOT NULL DEFAULT 0, -- SQL select/update (first arrival yyyymmdd)

@@ -121,7 +121,7 @@ Partial Public Class frmH0322MH
         gudtGoukei.decTSDKEIN = decT_Keid
 
         gudtGoukei.decNEBIKI = 0
-        gudtGoukei.decSORYO = txtUnsou.Text
+        gudtGoukei.decSORYO = fncCheck_CLng(txtUnsou.Text)
         ' Formatting to whole units and parsing back stores the tax without a fraction, e.g.
         ' 1234.6 becomes 1235.
         gudtGoukei.decTAXKIN = fncCheck_CLng(Format(dec消費税額, "##,###,###,##0"))
@@ -457,8 +457,8 @@ Partial Public Class frmH0322MH
                 If gobjHACY.FncHACYU_DATA_Get(.intHGyo) = True AndAlso 0 < gobjHACY.mintM_Raed_Max AndAlso gobjHACY.mudtM(1).lngJAN = .lngJAN Then
                     If .intchkDelete = 1 Or genmMode = 処理Mode.削除 Then
                         ' A deleted row, or delete mode, takes this slip's current share back out
-                        ' of the order's received count.
-                        .intHSIKosu = .intHSIKosu - CInt(gobjHACY.mudtM(1).decSIKOSU - decNowSIIRE)
+                        ' of the order's received count, e.g. 13 - 10 = 3.
+                        .intHSIKosu = CInt(gobjHACY.mudtM(1).decSIKOSU - decNowSIIRE)
                     Else
                         ' Received count is the order's stored count minus this slip's earlier
                         ' share plus the current quantity, e.g. 8 - 3 + 5 = 10.

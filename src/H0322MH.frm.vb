@@ -196,9 +196,10 @@ Partial Public Class frmH0322MH
         Dim XmlSer As New System.Xml.Serialization.XmlSerializer(GetType(XmlData))
         ' Text is decoded with the system ANSI code page unless the file starts with a byte-order
         ' mark. An encoding named in the XML declaration is not used.
-        Dim objRead As New System.IO.StreamReader(strファイル名, System.Text.Encoding.Default)
+        Dim objRead As System.IO.StreamReader = Nothing
 
         Try
+            objRead = New System.IO.StreamReader(strファイル名, System.Text.Encoding.Default)
             ' XMLファイルを読み込み逆シリアル化
             mXml画面定義 = CType(XmlSer.Deserialize(objRead), XmlData)
             objRead.Close()
@@ -209,9 +210,10 @@ Partial Public Class frmH0322MH
             Call sub画面項目セット処理()
 
         Catch ex As Exception
-            ' Also reached when field conversion or screen setup fails after a good deserialize,
-            ' so the reader may already be closed. Closing it again does nothing.
-            objRead.Close()
+            ' Also reached when the file cannot be opened, so there may be no reader, and when field
+            ' conversion or screen setup fails after a good deserialize, so the reader may already
+            ' be closed. Closing it again does nothing.
+            If objRead IsNot Nothing Then objRead.Close()
             Dim strMSG As String
 
             strMSG = "運用設定情報の取得エラー" & vbCrLf & "プログラムを終了します"

@@ -243,7 +243,7 @@ Partial Class Template_F0322MH
         Me.ColumnHeaderCell2.Location = New System.Drawing.Point(152, 0)
         Me.ColumnHeaderCell2.Name = "ColumnHeaderCell2"
         Me.ColumnHeaderCell2.SelectionMode = GrapeCity.Win.MultiRow.MultiRowSelectionMode.None
-        Me.ColumnHeaderCell2.Size = New System.Drawing.Size(141, 22)
+        Me.ColumnHeaderCell2.Size = New System.Drawing.Size(131, 22)
         ColumnHeaderCell2_Style.BackColor = System.Drawing.Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(255, Byte), Integer))
         ColumnHeaderCell2_Style.Border = Border3
         ColumnHeaderCell2_Style.Font = New System.Drawing.Font("MS UI Gothic", 11.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
@@ -767,7 +767,7 @@ Partial Class Template_F0322MH
         Me.HINBAN.Location = New System.Drawing.Point(152, 0)
         Me.HINBAN.MaxLength = 15
         Me.HINBAN.Name = "HINBAN"
-        Me.HINBAN.Size = New System.Drawing.Size(141, 20)
+        Me.HINBAN.Size = New System.Drawing.Size(131, 20)
         HINBAN_Style.BackColor = System.Drawing.SystemColors.Window
         Border26.Bottom = New GrapeCity.Win.MultiRow.Line(GrapeCity.Win.MultiRow.LineStyle.Thin, System.Drawing.Color.LightGray)
         Border26.Left = New GrapeCity.Win.MultiRow.Line(GrapeCity.Win.MultiRow.LineStyle.Thin, System.Drawing.Color.LightGray)

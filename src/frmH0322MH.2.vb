@@ -213,18 +213,18 @@ Partial Public Class frmH0322MH
         sub画面初期化(False)
         pnlKey.Enabled = True
 
-        ' 99999 means the store is not fixed. Otherwise the fixed store is shown and the store
-        ' fields are locked.
+        ' 99999 means the store is not fixed, and the own store is shown. Otherwise the fixed store
+        ' is shown and the store fields are locked.
         If gintIni処理店舗 <> 99999 Then
             txtTenpo.Text = gintIni処理店舗.ToString
             txtTenpo.Enabled = False
             lblTenpoNM.Text = fncGetNM_MyTable(gdtbTENPO, gintIni処理店舗)
             cboTenpo.Enabled = False
             lblTenpoCD.Enabled = False
+        Else
+            txtTenpo.Text = gintIni店舗.ToString
+            lblTenpoNM.Text = fncGetNM_MyTable(gdtbTENPO, gintIni店舗)
         End If
-        ' This runs in both cases, so the store box always ends up holding gintIni店舗.
-        txtTenpo.Text = gintIni店舗.ToString
-        lblTenpoNM.Text = fncGetNM_MyTable(gdtbTENPO, gintIni店舗)
 
         '***** 来荷数入力タイプ数量小数桁 *****
         '***** 来荷数入力タイプ原価小数桁 *****

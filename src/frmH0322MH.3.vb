@@ -84,9 +84,9 @@ Partial Public Class frmH0322MH
                         Else
                             mctrlKey(i).Text = ""
                             lblTenpoNM.Text = ""
+                            mctrlKey(i).Text = gintIni店舗.ToString
+                            lblTenpoNM.Text = fncGetNM_MyTable(gdtbTENPO, gintIni店舗)
                         End If
-                        mctrlKey(i).Text = gintIni店舗.ToString
-                        lblTenpoNM.Text = fncGetNM_MyTable(gdtbTENPO, gintIni店舗)
                     Case 6
                         mctrlKey(i).Text = gudt項目(i).strNewSet
                         lblSiireNM.Text = ""
@@ -578,6 +578,7 @@ PassGuidMsg:
                     End With
                     mrsMeisai(intRow, "CM").ToolTipText = strWork
                 End If
+                mfrmCM.Dispose()
 
             Case "chkDelete"
                 '削除区分を反転

@@ -245,6 +245,7 @@ Partial Public Class frmH0322MH
                             lngJAN = .glngSelectedJan
                         End If
                     End With
+                    objJanList.Dispose()
                 End If
                 If 0 < lngJAN Then
                     Me.mrsMeisai(Row, "JAN").Value = lngJAN

@@ -473,10 +473,9 @@ Partial Public Class frmH0322MH
                     .decZDKEI_Old = gudtMeisai(i).decDKEI
                     .decZUKEI_Old = gudtMeisai(i).decUKEI
 
-                    ' Rises by at most one per line, so it reaches the highest GYO only when line
-                    ' numbers have no gaps.
+                    ' The highest GYO read, so added lines are numbered after it.
                     If mintMaxGyo < .intGYO Then
-                        mintMaxGyo = mintMaxGyo + 1
+                        mintMaxGyo = .intGYO
                     End If
 
                 End If

@@ -162,7 +162,7 @@ Partial Public Class frmH0322MH
             .intKIKAKCD5 = udtSYOHN.mintKIKAKCD5
             .intKIKAKCD6 = udtSYOHN.mintKIKAKCD6
             .intHINKUBN1 = udtSYOHN.mintHINKUBN1      '' 商品群コード（中分類）
-            .intHINKUBN2 = udtSYOHN.mintKIKAKCD2      '' 商品群コード（大分類）
+            .intHINKUBN2 = udtSYOHN.mintHINKUBN2      '' 商品群コード（大分類）
             .intGENKA = udtSYOHN.mintGENKA         '' 原価算入比率(区分)
             .intPRES = udtSYOHN.mintPRES          '' 価格作成フラグ
             .intMGyo = 0               '' 見出し行フラグ
@@ -172,7 +172,7 @@ Partial Public Class frmH0322MH
             .strNAME = udtSYOHN.mstrNM              '' 商品マスタより 画面表示用名称
             .strCOLONAME = udtSYOHN.mstrCOLOR           '' 商品マスタより 画面表示用 カラー名称
             .strSIZENAME = udtSYOHN.mstrSSIZE           '' 商品マスタより 画面表示用 サイズ名称
-            .strKISETUNM = udtSYOHN.mstrCOLOR           '' 商品マスタより 画面表示用 季節名称
+            .strKISETUNM = fncGetNM_MyTable(gdtb季節, udtSYOHN.mintKISETU) '' 商品マスタの季節より 画面表示用 季節名称
             .intSIRTAX = udtSYOHN.mintSIRTAX           ' 仕入課税区分     '' ADD 2014/05/12
             .decTAGTEIKA = udtSYOHN.mdecTEIKA        '' 旧見切不要なので、内部で価格ランク去せずにそのまま設定する
             .decTEIKA = udtSYOHN.mdecTEIKA        '' 旧見切不要なので、内部で価格ランク去せずにそのまま設定する
@@ -291,6 +291,7 @@ Partial Public Class frmH0322MH
             If drSITZ IsNot Nothing AndAlso Not drSITZ.IsClosed Then
                 drSITZ.Close()
             End If
+            cmdDB.Dispose()
         End Try
 
         Return intRet

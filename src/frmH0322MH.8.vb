@@ -444,7 +444,7 @@ Partial Public Class frmH0322MH
                 ' 還元率、還元額取得
                 gobjSYOHN.mudtSYOHN = New clsSYOHN.mclsSYOHN.Data(0) {}
                 gobjSYOHN.mudtSYOHN(0).mintKAISYA = gintIni会社
-                gobjSYOHN.mudtSYOHN(0).mintTENPO = fncCheck_CInt(Me.txtTenpo.Text)
+                gobjSYOHN.mudtSYOHN(0).mintTENPO = objHACY.mudtKey.intTENPO
                 gobjSYOHN.mudtSYOHN(0).mlngCD = .lngJAN
 
                 ' Rebate values are taken only when the product is found and has no delete date.

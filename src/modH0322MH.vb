@@ -1192,11 +1192,11 @@ Module modH0322MH
             ' flipped in place, so the rows must pass through here only once per fill.
             Select Case CInt(dtRow("KUBN"))
                 Case 2, 12
-                    dtRow("KOSU") = (-1 * CInt(dtRow("KOSU")))
+                    dtRow("KOSU") = (-1 * CDec(dtRow("KOSU")))
                     dtRow("DKEIN") = (-1 * CDec(dtRow("DKEIN")))
                     dtRow("UKEIN") = (-1 * CDec(dtRow("UKEIN")))
 
-                    dtRow("TKOSU") = (-1 * CInt(dtRow("TKOSU")))
+                    dtRow("TKOSU") = (-1 * CDec(dtRow("TKOSU")))
                     dtRow("TDKEIN") = (-1 * CDec(dtRow("TDKEIN")))
                     dtRow("TUKEIN") = (-1 * CDec(dtRow("TUKEIN")))
             End Select
@@ -1428,7 +1428,7 @@ Module modH0322MH
     ''' <summary>
     ''' Returns the code of a live product with the same maker, article, department, names and four
     ''' prices, 0 when none matches, or -1 on error. Text values are bound by name because
-    ''' BindByName is set.
+    ''' BindByName is set, and a blank text matches a blank column, which Oracle keeps as NULL.
     ''' </summary>
     Public Function fncGetSameDataJAN(ByVal udtM As clsSITZ.ClsSITZ.Data_M, _
                                       ByVal intTenpo As Integer) As Long
@@ -1444,12 +1444,12 @@ Module modH0322MH
         strSQL = strSQL & "   and TENPO = " + intTenpo.ToString
         strSQL = strSQL & "   and MAKER = " + udtM.intMAKER.ToString
 
-        strSQL = strSQL & "   and HINBAN = :HINBAN"
+        strSQL = strSQL & "   and NVL(HINBAN, ' ') = NVL(:HINBAN, ' ')"
         objCmd.Parameters.Add("HINBAN", If(udtM.strHINBAN, ""))
         strSQL = strSQL & "   and BUMON = " + udtM.intBUMON.ToString
-        strSQL = strSQL & "   and COLOR = :COLOR"
+        strSQL = strSQL & "   and NVL(COLOR, ' ') = NVL(:COLOR, ' ')"
         objCmd.Parameters.Add("COLOR", If(udtM.strCOLONAME, ""))
-        strSQL = strSQL & "   and SSIZE = :SSIZE"
+        strSQL = strSQL & "   and NVL(SSIZE, ' ') = NVL(:SSIZE, ' ')"
         objCmd.Parameters.Add("SSIZE", If(udtM.strSIZENAME, ""))
         strSQL = strSQL & "   and UKIN = " + udtM.decUKIN.ToString
         strSQL = strSQL & "   and DKIN = " + udtM.decDKIN.ToString
@@ -1470,9 +1470,12 @@ Module modH0322MH
             If objDR.Read = True Then
                 intCnt = CLng(objDR(0))
             End If
+            objDR.Close()
         Catch ex As Exception
             Call gobjCommDB.psbログ出力ERR(gstrPGMID, strSQL, Nothing)
             Return -1
+        Finally
+            objCmd.Dispose()
         End Try
 
         Return intCnt
@@ -1501,7 +1504,7 @@ Module modH0322MH
         strSQL = strSQL & "   and TENPO = " + intTenpo.ToString
         strSQL = strSQL & "   and MAKER = " + udtM.intMAKER.ToString
 
-        strSQL = strSQL & "   and HINBAN = :HINBAN"
+        strSQL = strSQL & "   and NVL(HINBAN, ' ') = NVL(:HINBAN, ' ')"
         objCmd.Parameters.Add("HINBAN", If(udtM.strHINBAN, ""))
         ' When the name-type flag is on, products are matched by colour or size text; otherwise
         ' they are matched by the numbers.
@@ -1647,7 +1650,7 @@ Module modH0322MH
         strSQL = strSQL & "   and CD =  " & lngJAN
         strSQL = strSQL & "   and DELDATE = 0 "
 
-        ' Returns the number of live rows updated: 0 when no row with DELDATE 0 matches, -1 when
+        ' Returns the number of live rows updated: 0 when no row with DELDATE 0 matches, -2 when
         ' the statement fails.
         intUpDateCNT = oraWrite(strSQL)
 
@@ -1680,11 +1683,12 @@ Module modH0322MH
 
         'シーケンスをリセットする
         strSQL = "DROP SEQUENCE LABELSEQ_999"
-        ' Success needs both statements to return 0. If the drop succeeds and the create fails, no
-        ' sequence remains. The new sequence starts at 1 and cycles back to 1 after 99999.
-        If oraWrite(strSQL) = 0 Then
+        ' Success needs both statements not to fail (-2); a schema statement returns -1. If the
+        ' drop succeeds and the create fails, no sequence remains. The new sequence starts at 1
+        ' and cycles back to 1 after 99999.
+        If oraWrite(strSQL) <> -2 Then
             strSQL = "CREATE SEQUENCE  LABELSEQ_999 MINVALUE 1 MAXVALUE 99999 CYCLE"
-            If oraWrite(strSQL) = 0 Then
+            If oraWrite(strSQL) <> -2 Then
                 blnRtn = True
             End If
         End If
@@ -1698,8 +1702,8 @@ Module modH0322MH
 
         Try
             ' The shared command object is reused, and its text is replaced on every call. Returns
-            ' the affected row count, or -1 after logging the SQL under the application's product
-            ' name.
+            ' the affected row count (-1 for a schema statement), or -2 after logging the SQL under
+            ' the application's product name.
             With gobjCommDB.mcmdMate
                 .CommandType = CommandType.Text
                 .CommandText = strSQL
@@ -1709,7 +1713,7 @@ Module modH0322MH
             oraWrite = gobjCommDB.mcmdMate.ExecuteNonQuery
         Catch ex As Exception
             gobjCommDB.psbログ出力ERR_LOG(Application.ProductName, strSQL, Nothing)
-            oraWrite = -1
+            oraWrite = -2
         End Try
 
         Return oraWrite

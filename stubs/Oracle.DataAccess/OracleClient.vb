@@ -146,9 +146,11 @@ Namespace Oracle.DataAccess.Client
             Return New OracleDataReader(fncMake().ExecuteReader())
         End Function
 
+        ''' <summary>The rows changed by INSERT, UPDATE, DELETE or MERGE; -1 for any other statement, as ODP.NET gives.</summary>
         Public Function ExecuteNonQuery() As Integer
             Using cmd = fncMake()
-                Return cmd.ExecuteNonQuery()
+                Dim intRows As Integer = cmd.ExecuteNonQuery()
+                Return If(Regex.IsMatch(CommandText, "^\s*(INSERT|UPDATE|DELETE|MERGE)\b", RegexOptions.IgnoreCase), intRows, -1)
             End Using
         End Function
 

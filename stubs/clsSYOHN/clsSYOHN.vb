@@ -42,6 +42,7 @@ Namespace clsSYOHN
             Public mintKIKAKCD5 As Integer
             Public mintKIKAKCD6 As Integer
             Public mintHINKUBN1 As Integer
+            Public mintHINKUBN2 As Integer
             Public mintGENKA As Integer
             Public mintPRES As Integer
             Public mintDELDATE As Integer
@@ -105,6 +106,7 @@ Namespace clsSYOHN
                 .mintKIKAKCD5 = CInt(row("KIKAKCD5"))
                 .mintKIKAKCD6 = CInt(row("KIKAKCD6"))
                 .mintHINKUBN1 = CInt(row("HINKUBN1"))
+                .mintHINKUBN2 = CInt(row("HINKUBN2"))
                 .mintGENKA = CInt(row("GENKA"))
                 .mintPRES = CInt(row("PRES"))
                 .mintDELDATE = CInt(row("DELDATE"))

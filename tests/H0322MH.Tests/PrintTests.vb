@@ -5,21 +5,21 @@ Imports H0322MH
 Public Class PrintTests
     Implements IDisposable
 
-    Private ReadOnly mfrm As frmH0322MH = Open()
+    Private mfrm As frmH0322MH = Open()
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Program.Close(mfrm)
     End Sub
 
     ''' <summary>Registers slip strDenp of supplier 100 in division intKubun with one line, 伝票印刷 ticked or not.</summary>
-    Private Sub Register(intKubun As Integer, strDenp As String, blnPrint As Boolean)
+    Private Sub Register(intKubun As Integer, strDenp As String, blnPrint As Boolean, Optional strKosu As String = "2")
         Run(Sub()
                 mfrm.cboKUBUN.SelectedIndex = intKubun - 1
                 mfrm.chkPrint.Checked = blnPrint
             End Sub)
         Click(mfrm.txtSiire) : Type("100") : Key(Keys.Enter)
         Click(mfrm.txtDenp) : Type(strDenp) : Key(Keys.Enter)
-        Enter("4901234567894") : Enter("2")
+        Enter("4901234567894") : Enter(strKosu)
         Key(Keys.F12)
         Assert.Equal("1行目のタグ番号の入力がありません。 中止しますか？", Message())
         Answer(DialogResult.No)
@@ -66,6 +66,15 @@ Public Class PrintTests
         Assert.Equal("0", Sql("SELECT SUM(DENPR) FROM SITZT"))
         Key(Keys.F9)
         Assert.Equal("印刷する伝票はありません。", Message())
+    End Sub
+
+    <Fact>
+    Public Sub F9_PrintsAReturnsFractionalQuantity()
+        Program.Close(mfrm)
+        mfrm = Open("UPDATE SNAME SET VALUE1 = 2 WHERE MAIN = 999 AND SUB = 34")
+        Register(2, "7", True, "1.5")
+        Assert.Equal("-1.5", Field(PrintView()(0), "合計"))
+        Confirm(False)
     End Sub
 
     <Fact>

@@ -76,6 +76,14 @@ Public Class SlipLoadTests
         Assert.Equal(10D, CDec(Value(mfrm, 0, "KOSU")))
     End Sub
 
+    <Fact>
+    Public Sub OrderSlipNumber_WithNoStoreGiven_TakesTheRebateOfTheOrdersStore()
+        mfrm = Open("UPDATE SYOHN SET BUDUMI_P = 10 WHERE TENPO = 1 AND CD = 4901234567894")
+        Run(Sub() mfrm.txtTenpo.Text = "")
+        Click(mfrm.txtH_Denp) : Type("5001") : Key(Keys.Enter)
+        Assert.Equal(1100D, Run(Function() gudtMeisai(1).decDKIN))
+    End Sub
+
     ''' <summary>New mode lists order slips (order 5001: 10 left on line 1), change mode purchase slips.</summary>
     <Theory>
     <InlineData(False, 10)>

@@ -36,7 +36,7 @@ Public Class SlipSaveTests
 
     <Fact>
     Public Sub F12New_WritesSlipLinesNewProductTagsAndDates()
-        mfrm = Open()
+        mfrm = Open("UPDATE SYOHN SET HINKUBN2 = 7, KIKAKCD2 = 3 WHERE CD = 4901234567894")
         StartSlip(mfrm)
         Enter("4901234567894") : Enter("2")
         GoCell(mfrm, 0, "TAG") : Enter("2")
@@ -52,6 +52,7 @@ Public Class SlipSaveTests
         Assert.Equal("1" & vbTab & "1" & vbTab & "100" & vbTab & "1" & vbTab & "3.00", Sql("SELECT TENPO, KUBN, SIIRE, DENP, TKOSU FROM SITZT WHERE DELDATE = 0"))
         Dim strLines = Sql("SELECT GYO, JAN, KOSU FROM SITZM ORDER BY GYO").Split(CChar(vbLf))
         Assert.Equal("1" & vbTab & "4901234567894" & vbTab & "2.00", strLines(0))
+        Assert.Equal("7", Sql("SELECT HINKUBN2 FROM SITZM WHERE GYO = 1"))
         Assert.Matches("^2\t20\d{11}\t1\.00$", strLines(1))
         Dim strJan = strLines(1).Split(CChar(vbTab))(1)
         Assert.Equal("TEST" & vbTab & "ZZ-9" & vbTab & "5" & vbTab & strToday & vbTab & strToday, Sql("SELECT NM, HINBAN, BUMON, SSDATE, ESDATE FROM SYOHN WHERE CD = " & strJan))
@@ -99,6 +100,44 @@ Public Class SlipSaveTests
     End Sub
 
     <Fact>
+    Public Sub NewProductCode_Type1_StartsTheLabelSequenceAgainPastItsLimit()
+        mfrm = Open("UPDATE SNAME SET VALUE1 = 1 WHERE MAIN = 999 AND SUB = 171", "ALTER SEQUENCE LABELSEQ_999 MAXVALUE 9999999 RESTART 100000")
+        StartSlip(mfrm)
+        HandLine(mfrm, 0, "5", "1", "500")
+        GoCell(mfrm, 0, "TAG") : Enter("2")
+        Assert.EndsWith("を新規登録しました。", Save())
+        Assert.StartsWith(String.Format("20100{0}00001", Today.Month + 40), Sql("SELECT JAN FROM SITZM"))
+    End Sub
+
+    ''' <summary>Type 2 codes carry the line number: a line added to a slip whose line 1 is gone takes line 3.</summary>
+    <Fact>
+    Public Sub NewProductCode_Type2_NumbersAnAddedLineAfterTheHighestLine()
+        mfrm = Open("UPDATE SNAME SET VALUE1 = 2 WHERE MAIN = 999 AND SUB = 171")
+        StartSlip(mfrm)
+        HandLine(mfrm, 0, "5", "1", "500")
+        GoCell(mfrm, 0, "TAG") : Enter("2")
+        Assert.EndsWith("を新規登録しました。", Save())
+        Sql("UPDATE SITZM SET GYO = 2; UPDATE TAGTR SET GYO = 2")
+        LoadSlip(Keys.F7)
+        HandLine(mfrm, 1, "5", "1", "600")
+        GoCell(mfrm, 1, "TAG") : Enter("2")
+        Assert.EndsWith("を変更登録しました。", Save())
+        Assert.StartsWith("200000013005", Sql("SELECT JAN FROM SITZM WHERE GYO = 3"))
+    End Sub
+
+    <Fact>
+    Public Sub NewProductCode_IsTakenAgainForALineWithTheSameDataAndNoArticle()
+        mfrm = Open("UPDATE SNAME SET VALUE2 = 1 WHERE MAIN = 999 AND SUB = 171")
+        For i As Integer = 1 To 2
+            StartSlip(mfrm)
+            HandLine(mfrm, 0, "5", "1", "500")
+            GoCell(mfrm, 0, "TAG") : Enter("2")
+            Assert.EndsWith("を新規登録しました。", Save())
+        Next
+        Assert.Equal("2" & vbTab & "1", Sql("SELECT COUNT(*), COUNT(DISTINCT JAN) FROM SITZM"))
+    End Sub
+
+    <Fact>
     Public Sub SetProduct_WritesItsComponentsOrRefusesAMissingOne()
         mfrm = Open()
         StartSlip(mfrm)
@@ -131,6 +170,17 @@ Public Class SlipSaveTests
     End Sub
 
     <Fact>
+    Public Sub F12New_TakesAnEmptyFreightBoxAsNoFreight()
+        mfrm = Open()
+        StartSlip(mfrm)
+        Enter("4901234567894") : Enter("2")
+        GoCell(mfrm, 0, "TAG") : Enter("2")
+        Click(mfrm.txtUnsou) : Type("")
+        Assert.EndsWith("を新規登録しました。", Save())
+        Assert.Equal("0.00", Sql("SELECT SORYO FROM SITZT"))
+    End Sub
+
+    <Fact>
     Public Sub OrderLines_RaiseAndAdjustTheReceivedQuantity()
         mfrm = Open()
         Click(mfrm.txtH_Denp) : Type("5001") : Key(Keys.Enter)
@@ -143,5 +193,19 @@ Public Class SlipSaveTests
         GoCell(mfrm, 0, "KOSU") : Enter("4")
         Assert.EndsWith("を変更登録しました。", Save())
         Assert.Equal("4.00" & vbTab & "0", Sql("SELECT SIKOSU, SIENDDATE FROM HACYM WHERE GYO = 1"))
+    End Sub
+
+    ''' <summary>Deleting the slip hands on the order's received count less this slip's 10 (another slip took 3).</summary>
+    <Fact>
+    Public Sub F12Delete_OfAnOrderSlip_LeavesTheOtherSlipsReceivedCount()
+        mfrm = Open()
+        Click(mfrm.txtH_Denp) : Type("5001") : Key(Keys.Enter)
+        Click(mfrm.txtDenp) : Key(Keys.Enter)
+        Assert.EndsWith("を新規登録しました。", Save())
+        Sql("UPDATE HACYM SET SIKOSU = 13 WHERE GYO = 1")
+        LoadSlip(Keys.F8)
+        Assert.EndsWith("を削除しました。", Save())
+        Assert.Equal(3, Run(Function() gobjSITZ.mudtM(1).intHSIKosu))
+        Assert.Equal("3.00", Sql("SELECT SIKOSU FROM HACYM WHERE GYO = 1"))
     End Sub
 End Class

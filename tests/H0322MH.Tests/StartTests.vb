@@ -128,4 +128,22 @@ Public Class StartTests
         Loop While Message(1) IsNot Nothing
         Assert.Same(Run(Function() mfrm.txtSDate), Focused())
     End Sub
+
+    <Fact>
+    Public Sub FixedProcessingStore_StaysInTheLockedStoreBox()
+        mfrm = Open("Xml処理店舗=2")
+        Assert.Equal("2 駅前店", Run(Function() mfrm.txtTenpo.Text & " " & mfrm.lblTenpoNM.Text))
+        Assert.False(Run(Function() mfrm.txtTenpo.Enabled))
+        Key(Keys.F3)
+        Assert.Equal("2 駅前店", Run(Function() mfrm.txtTenpo.Text & " " & mfrm.lblTenpoNM.Text))
+    End Sub
+
+    ''' <summary>Without its screen settings file the program waits on its own message to end, and does not crash.</summary>
+    <Fact>
+    Public Sub MissingScreenSettings_WaitsOnTheProgramsMessage()
+        mfrm = Open()
+        Program.Close(mfrm)
+        File.Delete(Path.Combine(gstrBin, "INI", "H0322MH_仕入入力.xml"))
+        Assert.Equal("124", Shell("cd '" & gstrBin & "' && MONO_IOMAP=all timeout 20 mono H0322MH.exe >/dev/null 2>&1; echo $?"))
+    End Sub
 End Class
