@@ -27,6 +27,14 @@ Public Class SlipSaveTests
         Assert.Equal("伝票番号 :   1 を新規登録しました。", Save())
     End Sub
 
+    ''' <summary>Registers a new slip with one line typed by hand (maker 10, department 5, qty 1, cost 500), tag label 2.</summary>
+    Private Sub HandSlip()
+        StartSlip(mfrm)
+        HandLine(mfrm, 0, "5", "1", "500")
+        GoCell(mfrm, 0, "TAG") : Enter("2")
+        Assert.EndsWith("を新規登録しました。", Save())
+    End Sub
+
     ''' <summary>Change or delete mode (F7/F8), slip 1 of supplier 100 loaded.</summary>
     Private Sub LoadSlip(k As Keys)
         Key(k)
@@ -89,10 +97,7 @@ Public Class SlipSaveTests
     <InlineData(3, "200100000001")>
     Public Sub NewProductCode_FollowsTheTypeOfSname171(intType As Integer, strCode As String)
         mfrm = Open("UPDATE SNAME SET VALUE1 = " & intType & " WHERE MAIN = 999 AND SUB = 171")
-        StartSlip(mfrm)
-        HandLine(mfrm, 0, "5", "1", "500")
-        GoCell(mfrm, 0, "TAG") : Enter("2")
-        Assert.EndsWith("を新規登録しました。", Save())
+        HandSlip()
         strCode = String.Format(strCode, Today.Month + 40)
         Dim intSum = Enumerable.Range(0, 12).Sum(Function(i) (Asc(strCode(i)) - 48) * If(i Mod 2 = 0, 1, 3))
         Assert.Equal(strCode & ((10 - intSum Mod 10) Mod 10).ToString, Sql("SELECT JAN FROM SITZM"))
@@ -102,10 +107,7 @@ Public Class SlipSaveTests
     <Fact>
     Public Sub NewProductCode_Type1_StartsTheLabelSequenceAgainPastItsLimit()
         mfrm = Open("UPDATE SNAME SET VALUE1 = 1 WHERE MAIN = 999 AND SUB = 171", "ALTER SEQUENCE LABELSEQ_999 MAXVALUE 9999999 RESTART 100000")
-        StartSlip(mfrm)
-        HandLine(mfrm, 0, "5", "1", "500")
-        GoCell(mfrm, 0, "TAG") : Enter("2")
-        Assert.EndsWith("を新規登録しました。", Save())
+        HandSlip()
         Assert.StartsWith(String.Format("20100{0}00001", Today.Month + 40), Sql("SELECT JAN FROM SITZM"))
     End Sub
 
@@ -113,10 +115,7 @@ Public Class SlipSaveTests
     <Fact>
     Public Sub NewProductCode_Type2_NumbersAnAddedLineAfterTheHighestLine()
         mfrm = Open("UPDATE SNAME SET VALUE1 = 2 WHERE MAIN = 999 AND SUB = 171")
-        StartSlip(mfrm)
-        HandLine(mfrm, 0, "5", "1", "500")
-        GoCell(mfrm, 0, "TAG") : Enter("2")
-        Assert.EndsWith("を新規登録しました。", Save())
+        HandSlip()
         Sql("UPDATE SITZM SET GYO = 2; UPDATE TAGTR SET GYO = 2")
         LoadSlip(Keys.F7)
         HandLine(mfrm, 1, "5", "1", "600")
@@ -129,10 +128,7 @@ Public Class SlipSaveTests
     Public Sub NewProductCode_IsTakenAgainForALineWithTheSameDataAndNoArticle()
         mfrm = Open("UPDATE SNAME SET VALUE2 = 1 WHERE MAIN = 999 AND SUB = 171")
         For i As Integer = 1 To 2
-            StartSlip(mfrm)
-            HandLine(mfrm, 0, "5", "1", "500")
-            GoCell(mfrm, 0, "TAG") : Enter("2")
-            Assert.EndsWith("を新規登録しました。", Save())
+            HandSlip()
         Next
         Assert.Equal("2" & vbTab & "1", Sql("SELECT COUNT(*), COUNT(DISTINCT JAN) FROM SITZM"))
     End Sub
