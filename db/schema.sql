@@ -8,11 +8,11 @@
 
 -- ---------------------------------------------------------------- masters
 CREATE TABLE SYSTM (                      -- system master, clsSYSTM.mudtSYSTM(0)
-  KAISYA    INT           NOT NULL,       -- key mintKAISYA          modH0322MH.vb:409
-  NM        VARCHAR(40)   NULL,           -- mstrNM (company name)   modH0322MH.vb:415
-  SIRLOCK   INT           NOT NULL DEFAULT 0, -- yyyymmdd or 0        modH0322MH.vb:413,423,428
-  HASU      INT           NOT NULL DEFAULT 0, -- rounding mode        modH0322MH.vb:414
-  SIDENGYO  INT           NOT NULL DEFAULT 0, -- max slip lines, 0=100 modH0322MH.vb:418-419
+  KAISYA    INT           NOT NULL,       -- key mintKAISYA          modH0322MH.vb
+  NM        VARCHAR(40)   NULL,           -- mstrNM (company name)   modH0322MH.vb
+  SIRLOCK   INT           NOT NULL DEFAULT 0, -- yyyymmdd or 0        modH0322MH.vb
+  HASU      INT           NOT NULL DEFAULT 0, -- rounding mode        modH0322MH.vb
+  SIDENGYO  INT           NOT NULL DEFAULT 0, -- max slip lines, 0=100 modH0322MH.vb
   PRIMARY KEY (KAISYA)
 ) DEFAULT CHARSET=utf8mb4;
 
@@ -20,56 +20,56 @@ CREATE TABLE SNAME (                      -- other-names master, clsSNAME
   KAISYA    INT           NOT NULL,       -- mintKAISYA / mintKaisya
   MAIN      INT           NOT NULL,       -- mintMAIN / mintMain (999 = settings, 3 season, 6 size, 8 colour, 98 CM)
   SUB       BIGINT        NOT NULL,       -- mlngSUB / mlngSub (Long in the class)
-  NM        VARCHAR(40)   NULL,           -- mstrSname_Name          modH0322MH.vb:1669; lists gdtb季節/Color/SIZE/CM
-  VALUE1    DECIMAL(15,3) NOT NULL DEFAULT 0, -- mdecVALUE1          modH0322MH.vb:451..713
-  VALUE2    DECIMAL(15,3) NOT NULL DEFAULT 0, -- mdecVALUE2          modH0322MH.vb:487,572,585,600,634,654
+  NM        VARCHAR(40)   NULL,           -- mstrSname_Name          modH0322MH.vb; lists gdtb季節/Color/SIZE/CM
+  VALUE1    DECIMAL(15,3) NOT NULL DEFAULT 0, -- mdecVALUE1          modH0322MH.vb
+  VALUE2    DECIMAL(15,3) NOT NULL DEFAULT 0, -- mdecVALUE2          modH0322MH.vb
   PRIMARY KEY (KAISYA, MAIN, SUB)
 ) DEFAULT CHARSET=utf8mb4;
 
 CREATE TABLE TANTO (                      -- staff master, clsTANTO
-  KAISYA    INT           NOT NULL,       -- mintKAISYA              frmH0322MH_____.vb:358; SQL E.KAISYA
-  CD        INT           NOT NULL,       -- mlngCD (staff code, UI max 99999) frmH0322MH_____.vb:359; SQL E.CD
-  NM        VARCHAR(40)   NULL,           -- mstrTANTO_Name          frmH0322MH_____.vb:398; SQL E.NM
-  PASSWORD  INT           NOT NULL DEFAULT 0, -- mintPassWord, 0 = none frmH0322MH_____.vb:367,371
-  LEVEL     INT           NOT NULL DEFAULT 0, -- mintLevel             frmH0322MH_____.vb:400
+  KAISYA    INT           NOT NULL,       -- mintKAISYA              frmH0322MH.FunctionKeys.vb; SQL E.KAISYA
+  CD        INT           NOT NULL,       -- mlngCD (staff code, UI max 99999) frmH0322MH.FunctionKeys.vb; SQL E.CD
+  NM        VARCHAR(40)   NULL,           -- mstrTANTO_Name          frmH0322MH.FunctionKeys.vb; SQL E.NM
+  PASSWORD  INT           NOT NULL DEFAULT 0, -- mintPassWord, 0 = none frmH0322MH.FunctionKeys.vb
+  LEVEL     INT           NOT NULL DEFAULT 0, -- mintLevel             frmH0322MH.FunctionKeys.vb
   PRIMARY KEY (KAISYA, CD)
 ) DEFAULT CHARSET=utf8mb4;
 
 CREATE TABLE TENPO (                      -- store master, clsTENPO / gdtbTENPO
-  KAISYA    INT           NOT NULL,       -- SQL C.KAISYA            modH0322MH.vb:1055
-  CD        INT           NOT NULL,       -- SQL C.CD; gdtbTENPO("CD") frmH0322MH.3.vb:419
-  NM        VARCHAR(40)   NULL,           -- SQL C.NM; gdtbTENPO("NM") frmH0322MH.3.vb:420
+  KAISYA    INT           NOT NULL,       -- SQL C.KAISYA            modH0322MH.vb
+  CD        INT           NOT NULL,       -- SQL C.CD; gdtbTENPO("CD") frmH0322MH.HeaderLookups.vb
+  NM        VARCHAR(40)   NULL,           -- SQL C.NM; gdtbTENPO("NM") frmH0322MH.HeaderLookups.vb
   PRIMARY KEY (KAISYA, CD)
 ) DEFAULT CHARSET=utf8mb4;
 
 CREATE TABLE SIIRE (                      -- supplier master, clsSIIRE.mudtSIIRE(0)
-  KAISYA    INT           NOT NULL,       -- mintKAISYA              H0322MH.frm.vb:714
-  CD        INT           NOT NULL,       -- mintCD (UI max 999999)  H0322MH.frm.vb:715
-  NM        VARCHAR(40)   NULL,           -- mstrNM                  H0322MH.frm.vb:722; SQL D.NM
-  SOUGAKU   INT           NOT NULL DEFAULT 0, -- 1 = tax-inclusive     H0322MH.frm.vb:725
-  TAXKUBN   INT           NOT NULL DEFAULT 0, -- purchase tax class    H0322MH.frm.vb:728
-  TAXCOMP   INT           NOT NULL DEFAULT 0, -- tax calc method       H0322MH.frm.vb:729
-  HAKUBN    INT           NOT NULL DEFAULT 0, -- order class           H0322MH.frm.vb:730
-  HAHOU     INT           NOT NULL DEFAULT 0, -- order method          H0322MH.frm.vb:731
-  DKEI_COMP INT           NOT NULL DEFAULT 0, -- cost rounding 0/1/2   H0322MH.frm.vb:732
-  UKEI_COMP INT           NOT NULL DEFAULT 0, -- retail rounding 0/1/2 H0322MH.frm.vb:733
+  KAISYA    INT           NOT NULL,       -- mintKAISYA              frmH0322MH.ScreenSetupAndHeaderChecks.vb
+  CD        INT           NOT NULL,       -- mintCD (UI max 999999)  frmH0322MH.ScreenSetupAndHeaderChecks.vb
+  NM        VARCHAR(40)   NULL,           -- mstrNM                  frmH0322MH.ScreenSetupAndHeaderChecks.vb; SQL D.NM
+  SOUGAKU   INT           NOT NULL DEFAULT 0, -- 1 = tax-inclusive     frmH0322MH.ScreenSetupAndHeaderChecks.vb
+  TAXKUBN   INT           NOT NULL DEFAULT 0, -- purchase tax class    frmH0322MH.ScreenSetupAndHeaderChecks.vb
+  TAXCOMP   INT           NOT NULL DEFAULT 0, -- tax calc method       frmH0322MH.ScreenSetupAndHeaderChecks.vb
+  HAKUBN    INT           NOT NULL DEFAULT 0, -- order class           frmH0322MH.ScreenSetupAndHeaderChecks.vb
+  HAHOU     INT           NOT NULL DEFAULT 0, -- order method          frmH0322MH.ScreenSetupAndHeaderChecks.vb
+  DKEI_COMP INT           NOT NULL DEFAULT 0, -- cost rounding 0/1/2   frmH0322MH.ScreenSetupAndHeaderChecks.vb
+  UKEI_COMP INT           NOT NULL DEFAULT 0, -- retail rounding 0/1/2 frmH0322MH.ScreenSetupAndHeaderChecks.vb
   PRIMARY KEY (KAISYA, CD)
 ) DEFAULT CHARSET=utf8mb4;
 
 CREATE TABLE BUMON (                      -- department master, clsBUMON.mudtBUMON(0)
-  KAISYA    INT           NOT NULL,       -- mintKAISYA              FrmH0322MH.5.vb:458
-  CD        INT           NOT NULL,       -- mintCD (UI max 9999)    FrmH0322MH.5.vb:459
-  NM        VARCHAR(40)   NULL,           -- mstrNM                  FrmH0322MH.5.vb:476; SQL F.NM
-  SIRTAX    INT           NOT NULL DEFAULT 0, -- 0/1/2 valid           FrmH0322MH.5.vb:484-487, frmH0322MH.7.vb:88
-  IKUBN     INT           NOT NULL DEFAULT 0, -- consignment 0/1       FrmH0322MH.5.vb:465,468
-  BUDUMIP   DECIMAL(7,2)  NOT NULL DEFAULT 0, -- rebate %              FrmH0322MH.5.vb:490,493
-  BUDUMIKIN DECIMAL(15,2) NOT NULL DEFAULT 0, -- rebate amount         FrmH0322MH.5.vb:494,495
+  KAISYA    INT           NOT NULL,       -- mintKAISYA              frmH0322MH.GridCellChecks.vb
+  CD        INT           NOT NULL,       -- mintCD (UI max 9999)    frmH0322MH.GridCellChecks.vb
+  NM        VARCHAR(40)   NULL,           -- mstrNM                  frmH0322MH.GridCellChecks.vb; SQL F.NM
+  SIRTAX    INT           NOT NULL DEFAULT 0, -- 0/1/2 valid           frmH0322MH.GridCellChecks.vb frmH0322MH.ProductEntryAndSlipLoad.vb
+  IKUBN     INT           NOT NULL DEFAULT 0, -- consignment 0/1       frmH0322MH.GridCellChecks.vb
+  BUDUMIP   DECIMAL(7,2)  NOT NULL DEFAULT 0, -- rebate %              frmH0322MH.GridCellChecks.vb
+  BUDUMIKIN DECIMAL(15,2) NOT NULL DEFAULT 0, -- rebate amount         frmH0322MH.GridCellChecks.vb
   PRIMARY KEY (KAISYA, CD)
 ) DEFAULT CHARSET=utf8mb4;
 
 CREATE TABLE MAKER (                      -- maker master, only as gdtbMAKER (CD, NM)
   KAISYA    INT           NOT NULL,
-  CD        INT           NOT NULL,       -- FrmH0322MH.5.vb:96 (code check), H0322MH.frm.2.vb:351
+  CD        INT           NOT NULL,       -- frmH0322MH.GridCellChecks.vb (code check), frmH0322MH.TotalsAndSlipData.vb
   NM        VARCHAR(40)   NULL,           -- strHINKUBNNM, cut to 20 bytes
   PRIMARY KEY (KAISYA, CD)
 ) DEFAULT CHARSET=utf8mb4;
@@ -78,15 +78,15 @@ CREATE TABLE SYOHN (                      -- product master, clsSYOHN + own SQL 
   KAISYA    INT           NOT NULL,       -- SQL; mintKAISYA
   TENPO     INT           NOT NULL,       -- SQL; mintTENPO (0 when store lock SNAME 999/40 = 1)
   CD        BIGINT        NOT NULL,       -- SQL; mlngCD (JAN, up to 13 digits)
-  NM        VARCHAR(40)   NULL,           -- SQL frmH0322MH.7.vb:239; mstrNM
-  MAKER     INT           NOT NULL DEFAULT 0, -- SQL modH0322MH.vb:1445; mintMAKER
+  NM        VARCHAR(40)   NULL,           -- SQL frmH0322MH.ProductEntryAndSlipLoad.vb; mstrNM
+  MAKER     INT           NOT NULL DEFAULT 0, -- SQL modH0322MH.vb; mintMAKER
   HINBAN    VARCHAR(15)   NULL,           -- SQL :HINBAN / literal; mstrHINBAN
   BUMON     INT           NOT NULL DEFAULT 0, -- SQL; mintBUMON
-  SIIRE     INT           NOT NULL DEFAULT 0, -- SQL frmH0322MH.7.vb:220; mintSIIRE
+  SIIRE     INT           NOT NULL DEFAULT 0, -- SQL frmH0322MH.ProductEntryAndSlipLoad.vb; mintSIIRE
   COLOR     VARCHAR(20)   NULL,           -- SQL :COLOR / IS NULL; mstrCOLOR
   SSIZE     VARCHAR(20)   NULL,           -- SQL :SSIZE / IS NULL; mstrSSIZE
-  COLONO    INT           NOT NULL DEFAULT 0, -- SQL modH0322MH.vb:1518; mintCOLONO
-  SIZENO    INT           NOT NULL DEFAULT 0, -- SQL modH0322MH.vb:1528; mintSIZENO
+  COLONO    INT           NOT NULL DEFAULT 0, -- SQL modH0322MH.vb; mintCOLONO
+  SIZENO    INT           NOT NULL DEFAULT 0, -- SQL modH0322MH.vb; mintSIZENO
   KISETU    INT           NOT NULL DEFAULT 0, -- mintKISETU
   SETKUB    INT           NOT NULL DEFAULT 0, -- mintSETKUB (1 = set product)
   ITAK      INT           NOT NULL DEFAULT 0, -- mintITAK (consignment 0/1)
@@ -115,7 +115,7 @@ CREATE TABLE SYOHN (                      -- product master, clsSYOHN + own SQL 
   SSDATE    INT           NOT NULL DEFAULT 0, -- SQL select/update (first arrival yyyymmdd)
   ESDATE    INT           NOT NULL DEFAULT 0, -- SQL select/update (last arrival yyyymmdd)
   HKOSU     DECIMAL(11,2) NOT NULL DEFAULT 0, -- SQL select/update
-  SETDATE   INT           NOT NULL DEFAULT 0, -- SQL ORDER BY SETDATE DESC frmH0322MH.7.vb:260
+  SETDATE   INT           NOT NULL DEFAULT 0, -- SQL ORDER BY SETDATE DESC frmH0322MH.ProductEntryAndSlipLoad.vb
   HENDATE   INT           NOT NULL DEFAULT 0, -- SQL update
   KOSDATE   INT           NOT NULL DEFAULT 0, -- SQL update
   KOSTIME   INT           NOT NULL DEFAULT 0, -- SQL update (hhmmss)
@@ -127,16 +127,16 @@ CREATE TABLE SYOHN (                      -- product master, clsSYOHN + own SQL 
 ) DEFAULT CHARSET=utf8mb4;
 
 CREATE TABLE SETMF (                      -- set (bundle) master, clsSETMF
-  KAISYA    INT           NOT NULL,       -- mintKaisya              modH0322MH.vb:798
-  TENPO     INT           NOT NULL,       -- mintTenpo (0 under store lock) modH0322MH.vb:799,804
-  CD        BIGINT        NOT NULL,       -- mlngCd = set product JAN modH0322MH.vb:800
-  GYO       INT           NOT NULL,       -- mudtSETMF(i).mintGYO    modH0322MH.vb:828
-  JAN       BIGINT        NOT NULL DEFAULT 0, -- component JAN mlngJAN  modH0322MH.vb:819,831
-  KOSU      DECIMAL(11,2) NOT NULL DEFAULT 0, -- per set mdecKOSU       modH0322MH.vb:838
-  DKIN      DECIMAL(15,2) NOT NULL DEFAULT 0, -- mdecDKIN               modH0322MH.vb:839
-  DKINS     DECIMAL(15,2) NOT NULL DEFAULT 0, -- mdecDKINS              modH0322MH.vb:840
-  UKIN      DECIMAL(15,2) NOT NULL DEFAULT 0, -- mdecUKIN               modH0322MH.vb:841
-  UKINS     DECIMAL(15,2) NOT NULL DEFAULT 0, -- mdecUKINS              modH0322MH.vb:842
+  KAISYA    INT           NOT NULL,       -- mintKaisya              modH0322MH.vb
+  TENPO     INT           NOT NULL,       -- mintTenpo (0 under store lock) modH0322MH.vb
+  CD        BIGINT        NOT NULL,       -- mlngCd = set product JAN modH0322MH.vb
+  GYO       INT           NOT NULL,       -- mudtSETMF(i).mintGYO    modH0322MH.vb
+  JAN       BIGINT        NOT NULL DEFAULT 0, -- component JAN mlngJAN  modH0322MH.vb
+  KOSU      DECIMAL(11,2) NOT NULL DEFAULT 0, -- per set mdecKOSU       modH0322MH.vb
+  DKIN      DECIMAL(15,2) NOT NULL DEFAULT 0, -- mdecDKIN               modH0322MH.vb
+  DKINS     DECIMAL(15,2) NOT NULL DEFAULT 0, -- mdecDKINS              modH0322MH.vb
+  UKIN      DECIMAL(15,2) NOT NULL DEFAULT 0, -- mdecUKIN               modH0322MH.vb
+  UKINS     DECIMAL(15,2) NOT NULL DEFAULT 0, -- mdecUKINS              modH0322MH.vb
   PRIMARY KEY (KAISYA, TENPO, CD, GYO)
 ) DEFAULT CHARSET=utf8mb4;
 
@@ -167,9 +167,9 @@ CREATE TABLE SITZT (                      -- slip header/total, clsSITZ.Data_T +
   SEQ       INT           NOT NULL,       -- intSEQ; SQL
   DDATE     INT           NOT NULL,       -- intDDATE (slip date yyyymmdd); SQL
   DENP      INT           NOT NULL,       -- intDENP (slip no., up to 8 digits); SQL
-  CYOUAI    INT           NOT NULL DEFAULT 0, -- Data_Key.intCYOUAI     H0322MH.frm.2.vb:256
-  GYO       INT           NOT NULL DEFAULT 0, -- Data_T.intGYO          modH0322MH.vb:740
-  TANTO     INT           NOT NULL DEFAULT 0, -- lngTANTO               H0322MH.frm.2.vb:109
+  CYOUAI    INT           NOT NULL DEFAULT 0, -- Data_Key.intCYOUAI     frmH0322MH.TotalsAndSlipData.vb
+  GYO       INT           NOT NULL DEFAULT 0, -- Data_T.intGYO          modH0322MH.vb
+  TANTO     INT           NOT NULL DEFAULT 0, -- lngTANTO               frmH0322MH.TotalsAndSlipData.vb
   TKOSU     DECIMAL(11,2) NOT NULL DEFAULT 0, -- SQL G.TKOSU; decTKOSU
   TDKEI     DECIMAL(15,2) NOT NULL DEFAULT 0,
   TDKEIS    DECIMAL(15,2) NOT NULL DEFAULT 0,
@@ -209,8 +209,8 @@ CREATE TABLE SITZT (                      -- slip header/total, clsSITZ.Data_T +
   ZAN       BIGINT        NOT NULL DEFAULT 0, -- lngZAN
   MEMO      VARCHAR(50)   NULL,           -- SQL G.MEMO; strMEMO (txtBiko MaxLength 50)
   DENPR     INT           NOT NULL DEFAULT 0, -- SQL G.DENPR = 1; intDENPR; FncSITZ_Update_DENPR
-  TNMTNO    INT           NOT NULL DEFAULT 0, -- SQL G.TNMTNO; mintTNMTNO frmH0322MH_____.vb:539
-  PGMID     VARCHAR(10)   NULL,           -- mstrPGMID                frmH0322MH_____.vb:542
+  TNMTNO    INT           NOT NULL DEFAULT 0, -- SQL G.TNMTNO; mintTNMTNO frmH0322MH.FunctionKeys.vb
+  PGMID     VARCHAR(10)   NULL,           -- mstrPGMID                frmH0322MH.FunctionKeys.vb
   SETDATE   INT           NOT NULL DEFAULT 0, -- audit (stand-in)
   HENDATE   INT           NOT NULL DEFAULT 0, -- audit (stand-in)
   KOSDATE   INT           NOT NULL DEFAULT 0, -- audit (stand-in)
@@ -311,23 +311,23 @@ CREATE TABLE SITZM (                      -- slip lines, clsSITZ.Data_M (mudtM a
 
 -- ---------------------------------------------------------------- order slips (clsHACY)
 CREATE TABLE HACYM (                      -- order lines, clsHACY.mudtM(i) with mudtKey
-  KAISYA    INT           NOT NULL,       -- mudtKey.intKAISYA       frmH0322MH.8.vb:238
-  S_DATE    INT           NOT NULL,       -- intS_DATE (order date)  frmH0322MH.8.vb:239
-  TENPO     INT           NOT NULL,       -- intTENPO                frmH0322MH.8.vb:242
-  KUBN      INT           NOT NULL,       -- intKUBN (always 1 here) frmH0322MH.8.vb:246
-  SIIRE     INT           NOT NULL,       -- intSIIRE                frmH0322MH.8.vb:247
-  DENP      INT           NOT NULL,       -- intDENP                 frmH0322MH.8.vb:248
-  GYO       INT           NOT NULL,       -- mudtM(i).intGYO         frmH0322MH.8.vb:535
-  MGYO      INT           NOT NULL DEFAULT 0, -- intMGYO             frmH0322MH.8.vb:536
-  TANTO     INT           NOT NULL DEFAULT 0, -- lngTANTO            frmH0322MH.8.vb:435
+  KAISYA    INT           NOT NULL,       -- mudtKey.intKAISYA       frmH0322MH.OrderSlipLoad.vb
+  S_DATE    INT           NOT NULL,       -- intS_DATE (order date)  frmH0322MH.OrderSlipLoad.vb
+  TENPO     INT           NOT NULL,       -- intTENPO                frmH0322MH.OrderSlipLoad.vb
+  KUBN      INT           NOT NULL,       -- intKUBN (always 1 here) frmH0322MH.OrderSlipLoad.vb
+  SIIRE     INT           NOT NULL,       -- intSIIRE                frmH0322MH.OrderSlipLoad.vb
+  DENP      INT           NOT NULL,       -- intDENP                 frmH0322MH.OrderSlipLoad.vb
+  GYO       INT           NOT NULL,       -- mudtM(i).intGYO         frmH0322MH.OrderSlipLoad.vb
+  MGYO      INT           NOT NULL DEFAULT 0, -- intMGYO             frmH0322MH.OrderSlipLoad.vb
+  TANTO     INT           NOT NULL DEFAULT 0, -- lngTANTO            frmH0322MH.OrderSlipLoad.vb
   MAKER     INT           NOT NULL DEFAULT 0,
   BUMON     INT           NOT NULL DEFAULT 0,
-  JAN       BIGINT        NOT NULL DEFAULT 0, -- H0322MH.frm.2.vb:457 (must equal the slip line's JAN)
+  JAN       BIGINT        NOT NULL DEFAULT 0, -- frmH0322MH.TotalsAndSlipData.vb (must equal the slip line's JAN)
   TOKUBAI   INT           NOT NULL DEFAULT 0,
   HAHOU     INT           NOT NULL DEFAULT 0,
-  ITAK      INT           NOT NULL DEFAULT 0, -- mudtM(1).intITAK    frmH0322MH.8.vb:332
+  ITAK      INT           NOT NULL DEFAULT 0, -- mudtM(1).intITAK    frmH0322MH.OrderSlipLoad.vb
   TAXKUBN   INT           NOT NULL DEFAULT 0,
-  KOSU      DECIMAL(11,2) NOT NULL DEFAULT 0, -- ordered               frmH0322MH.8.vb:460,561
+  KOSU      DECIMAL(11,2) NOT NULL DEFAULT 0, -- ordered               frmH0322MH.OrderSlipLoad.vb
   SDKIN     DECIMAL(15,2) NOT NULL DEFAULT 0,
   SDKINS    DECIMAL(15,2) NOT NULL DEFAULT 0,
   UKIN      DECIMAL(15,2) NOT NULL DEFAULT 0,
@@ -344,7 +344,7 @@ CREATE TABLE HACYM (                      -- order lines, clsHACY.mudtM(i) with 
   GENKA     INT           NOT NULL DEFAULT 0,
   PRES      INT           NOT NULL DEFAULT 0,
   LABELNO   INT           NOT NULL DEFAULT 0,
-  MEMO1     VARCHAR(50)   NULL,           -- line 1's MEMO1 becomes the slip remark frmH0322MH.8.vb:328
+  MEMO1     VARCHAR(50)   NULL,           -- line 1's MEMO1 becomes the slip remark frmH0322MH.OrderSlipLoad.vb
   MEMO2     VARCHAR(50)   NULL,
   SIDATE    INT           NOT NULL DEFAULT 0, -- received: Data_M.intHSIDate    -> written back by clsSITZ
   SIKOSU    DECIMAL(11,2) NOT NULL DEFAULT 0, -- received qty: intHSIKosu
@@ -357,7 +357,7 @@ CREATE TABLE HACYM (                      -- order lines, clsHACY.mudtM(i) with 
 
 -- ---------------------------------------------------------------- tags (clsTAGTR)
 CREATE TABLE TAGTR (
-  KAISYA    INT           NOT NULL,       -- mintKAISYA              frmH0322MH.6.vb:301/316
+  KAISYA    INT           NOT NULL,       -- mintKAISYA              frmH0322MH.LineCalcAndDisplay.vb
   S_DATE    INT           NOT NULL,       -- mintS_DATE
   TENPO     INT           NOT NULL,       -- mintTENPO
   DENPNO    INT           NOT NULL,       -- 33 = order slip, 36 = receiving slip
@@ -367,21 +367,21 @@ CREATE TABLE TAGTR (
   SEQ       INT           NOT NULL,       -- order slips: = DENP
   GYO       INT           NOT NULL,
   MGYO      INT           NOT NULL DEFAULT 0,
-  LABELNO   INT           NOT NULL DEFAULT 0, -- mudtTAGTR(0).mintLABELNO frmH0322MH.6.vb:334
-  KOSU      DECIMAL(11,2) NOT NULL DEFAULT 0, -- mdecKOSU                 frmH0322MH.6.vb:335
-  TEIKA     DECIMAL(15,2) NOT NULL DEFAULT 0, -- mdecTEIKA                frmH0322MH.6.vb:338,342
-  CM1       INT           NOT NULL DEFAULT 0, -- mintCM1 (SNAME 98 code) frmH0322MH.6.vb:336
-  CM2       INT           NOT NULL DEFAULT 0, -- mintCM2                  frmH0322MH.6.vb:337
-  HDATE     INT           NOT NULL DEFAULT 0, -- mintHDATE (issued date)  frmH0322MH.6.vb:345
-  MEMO1     VARCHAR(40)   NULL,           -- mstrMEMO1                frmH0322MH.6.vb:349
-  MEMO2     VARCHAR(40)   NULL,           -- mstrMEMO2                frmH0322MH.6.vb:350
+  LABELNO   INT           NOT NULL DEFAULT 0, -- mudtTAGTR(0).mintLABELNO frmH0322MH.LineCalcAndDisplay.vb
+  KOSU      DECIMAL(11,2) NOT NULL DEFAULT 0, -- mdecKOSU                 frmH0322MH.LineCalcAndDisplay.vb
+  TEIKA     DECIMAL(15,2) NOT NULL DEFAULT 0, -- mdecTEIKA                frmH0322MH.LineCalcAndDisplay.vb
+  CM1       INT           NOT NULL DEFAULT 0, -- mintCM1 (SNAME 98 code) frmH0322MH.LineCalcAndDisplay.vb
+  CM2       INT           NOT NULL DEFAULT 0, -- mintCM2                  frmH0322MH.LineCalcAndDisplay.vb
+  HDATE     INT           NOT NULL DEFAULT 0, -- mintHDATE (issued date)  frmH0322MH.LineCalcAndDisplay.vb
+  MEMO1     VARCHAR(40)   NULL,           -- mstrMEMO1                frmH0322MH.LineCalcAndDisplay.vb
+  MEMO2     VARCHAR(40)   NULL,           -- mstrMEMO2                frmH0322MH.LineCalcAndDisplay.vb
   PRIMARY KEY (KAISYA, S_DATE, TENPO, DENPNO, KUBN, SIIRE, DENP, SEQ, GYO, MGYO)
 ) DEFAULT CHARSET=utf8mb4;
 
 -- ---------------------------------------------------------------- sequences
--- LABELSEQ_999: drawn by clsCommDB.pfcGetLabelSEQ_999 (modH0322MH.vb:1304), reset by the program
--- itself with exactly this statement (modH0322MH.vb:1686).
+-- LABELSEQ_999: drawn by clsCommDB.pfcGetLabelSEQ_999 (modH0322MH.vb), reset by the program
+-- itself with exactly this statement (modH0322MH.vb).
 CREATE SEQUENCE LABELSEQ_999 MINVALUE 1 MAXVALUE 99999 CYCLE;
 -- Slip-number sequence behind clsCommDB.pfcGetSirtzSEQ_999 / mintSirtzSEQ_999
--- (H0322MH.frm.vb:472-473); name inferred from the member name, not visible in the source.
+-- (frmH0322MH.ScreenSetupAndHeaderChecks.vb); name inferred from the member name, not visible in the source.
 CREATE SEQUENCE SIRTZSEQ_999 MINVALUE 1 MAXVALUE 99999999 CYCLE;

@@ -3,11 +3,11 @@
 -- Loaded by stubs/db/start.sh after db/schema.sql (sql_mode 'ORACLE,STRICT_ALL_TABLES').
 
 -- System row. SIRLOCK = last day of last month, so the unlock window (lock + 1 day .. end of that
--- month, modH0322MH.vb:423-436) is this month; a date of last month is refused.
+-- month, modH0322MH.vb) is this month; a date of last month is refused.
 INSERT INTO SYSTM (KAISYA, NM, SIRLOCK, HASU, SIDENGYO)
 VALUES (1, 'サンプル商事', DATE_FORMAT(LAST_DAY(CURDATE() - INTERVAL 1 MONTH), '%Y%m%d') + 0, 0, 100);
 
--- Settings read at start (main 999, modH0322MH.vb:441-712). 48 VALUE1 must print as two digits.
+-- Settings read at start (main 999, modH0322MH.vb). 48 VALUE1 must print as two digits.
 -- The others hold their default 0; 183 is left out on purpose (found at all = department name first).
 INSERT INTO SNAME (KAISYA, MAIN, SUB, NM, VALUE1, VALUE2) VALUES
  (1, 999,  23, '合計非表示',           0, 0),
