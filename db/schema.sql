@@ -3,8 +3,7 @@
 -- Plain MariaDB types: yyyymmdd dates / hhmmss times as INT, codes as INT (JAN as BIGINT),
 -- amounts and quantities as DECIMAL, names as VARCHAR. Numeric columns NOT NULL DEFAULT 0
 -- (the program does CInt(dr(i)) on several of them, which throws on DBNull); text columns
--- nullable so a stand-in can keep Oracle's ''-is-NULL behaviour (SCHEMA.md section 1.4).
--- Column provenance is in the design notes, SCHEMA.md section 2.
+-- nullable so a stand-in can keep Oracle's ''-is-NULL behaviour.
 
 -- ---------------------------------------------------------------- masters
 CREATE TABLE SYSTM (                      -- system master, clsSYSTM.mudtSYSTM(0)

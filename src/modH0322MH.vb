@@ -275,7 +275,6 @@ Module modH0322MH
     Public gintDispSort_04 As Integer = 0
 
     Public Function fncStartMain() As Boolean
-        Dim strMsg As String = ""
         gstrAPL_PATH = System.Windows.Forms.Application.StartupPath
         gobjCommDB.mstrPATH = gstrAPL_PATH
         gobjCommDB.mstrPGMID = gstrPGMID
@@ -283,8 +282,7 @@ Module modH0322MH
         ' gobjCommDB must already be assigned. The path and program id are set before the common
         ' start, and the XML settings are copied only after it succeeds.
         If gobjCommDB.pfc共通開始(Nothing) = False Then
-            strMsg = "プログラム開始できませんでした。強制終了いたします。"
-            MessageBox.Show(strMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            MessageBox.Show("プログラム開始できませんでした。強制終了いたします。", "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
             'プログラム終了
             Return False
@@ -341,8 +339,6 @@ Module modH0322MH
         Dim dteWork1 As DateTime
         Dim dteWork2 As DateTime
         Dim dteWork3 As DateTime
-        Dim dteWork4 As DateTime
-        Dim dteWork5 As DateTime
 
         'DBオープン
         If gobjCommDB.mcnnMate.State <> ConnectionState.Closed OrElse gobjCommDB.pfcDBOpen() Then
@@ -428,9 +424,7 @@ Module modH0322MH
                     dteWork1 = DateTime.Parse(Format(gintLockDate, "0000/00/00"))
                     dteWork2 = dteWork1.AddDays(1)
                     dteWork1 = New DateTime(dteWork2.Year, dteWork2.Month, 1)
-                    dteWork4 = dteWork1
-                    dteWork5 = dteWork4.AddMonths(1)
-                    dteWork3 = dteWork5.AddDays(-1)
+                    dteWork3 = dteWork1.AddMonths(1).AddDays(-1)
                     gstrUnLockFrom = CStr(dteWork2)
                     gstrUnLockTo = CStr(dteWork3)
                 End If
@@ -787,11 +781,9 @@ Module modH0322MH
         ' product was not found; components added before it stay in the list.
         Dim blnRet As Boolean
         Dim intIP2 As Integer
-        Dim intIP As Integer
         Dim intCnt As Integer
         Dim udtMBara As New clsSITZ.ClsSITZ.Data_M
 
-        intIP = 0
         intIP2 = 0
 
         With gobjSETMF
@@ -918,7 +910,6 @@ Module modH0322MH
     Public Function fncPrint(CntFP As cntFkeyPanel.cntFkeyPanel, strSQL As String) As Boolean
         Dim intCnt1 As Integer = -1
         Dim objRptSITZ As rptSITZ
-        Dim strMsg As String = ""
         Dim dtColum As DataColumn
 
         CntFP.mcntFPstrMsg = " 印刷データ収集中・・・"
@@ -944,8 +935,7 @@ Module modH0322MH
         intCnt1 = gobjSITZ.FncSQL_DataTable_EXEC(strSQL, gdtbPrint)
 
         If intCnt1 = 0 Then
-            strMsg = "印刷する伝票はありません。"
-            MessageBox.Show(strMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("印刷する伝票はありません。", "確認", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Return False
         End If
 
@@ -1310,9 +1300,9 @@ Module modH0322MH
             ' 1:仕入先、ＳＫ区分、日付(年月)、伝票番号
             ' 2:仕入先、ＳＫ区分、日付(年月)
             If gintJan1Type = 1 Then
-                ' Type 1 has only five digits for the sequence. A value above 99999 (the same
-                ' number as C_本部店舗) resets the sequence and draws again.
-                If gobjCommDB.mintLabelSEQ_999 > C_本部店舗 Then
+                ' Type 1 has only five digits for the sequence. A value above 99999 resets the
+                ' sequence and draws again.
+                If gobjCommDB.mintLabelSEQ_999 > 99999 Then
                     '上限を超えたらSEQ-999の初期化
                     If ResetLabelSEQ_999() = False Then
                         Return -2
@@ -1342,7 +1332,7 @@ Module modH0322MH
                     End If
                     Continue Do
                 End If
-                gobj共通JAN.mlngInJAN = CLng(gintJan1Hedda.ToString("00") & intMaker.ToString("000").ToString _
+                gobj共通JAN.mlngInJAN = CLng(gintJan1Hedda.ToString("00") & intMaker.ToString("000") _
                                              & gobjCommDB.mintLabelSEQ_999.ToString("0000000"))
             End If
 
@@ -1435,7 +1425,7 @@ Module modH0322MH
         Dim objDR As Oracle.DataAccess.Client.OracleDataReader
         Dim objCmd As New Oracle.DataAccess.Client.OracleCommand
         Dim strSQL As String = ""
-        Dim intCnt As Long = 0
+        Dim lngJAN As Long = 0
 
         objCmd.BindByName = True
 
@@ -1468,7 +1458,7 @@ Module modH0322MH
 
             objDR = objCmd.ExecuteReader()
             If objDR.Read = True Then
-                intCnt = CLng(objDR(0))
+                lngJAN = CLng(objDR(0))
             End If
             objDR.Close()
         Catch ex As Exception
@@ -1478,7 +1468,7 @@ Module modH0322MH
             objCmd.Dispose()
         End Try
 
-        Return intCnt
+        Return lngJAN
 
     End Function
 
@@ -1490,7 +1480,7 @@ Module modH0322MH
         Dim objDR As Oracle.DataAccess.Client.OracleDataReader = Nothing
         Dim objCmd As New Oracle.DataAccess.Client.OracleCommand
         Dim strSQL As String = ""
-        Dim intCnt As Long = 0
+        Dim lngJAN As Long = 0
 
         objCmd.BindByName = True
 
@@ -1550,11 +1540,11 @@ Module modH0322MH
 
             objDR = objCmd.ExecuteReader()
             If objDR.Read = True Then
-                intCnt = CLng(objDR(0))
+                lngJAN = CLng(objDR(0))
             End If
         Catch ex As Exception
             Call gobjCommDB.psbログ出力ERR(gstrPGMID, strSQL, Nothing)
-            intCnt = -1
+            lngJAN = -1
         End Try
 
         If Not objDR Is Nothing Then
@@ -1562,7 +1552,7 @@ Module modH0322MH
         End If
         objCmd.Dispose()
 
-        Return intCnt
+        Return lngJAN
 
     End Function
 
@@ -1621,7 +1611,6 @@ Module modH0322MH
                                       ByVal decHKOSU As Decimal) As Integer
 
         Dim strSQL As String = ""
-        Dim intUpDateCNT As Integer = 0
 
         strSQL = " update SYOHN set"
         strSQL = strSQL & "  HENDATE = " & gobjCommDB.mintSYSDATE
@@ -1652,9 +1641,7 @@ Module modH0322MH
 
         ' Returns the number of live rows updated: 0 when no row with DELDATE 0 matches, -2 when
         ' the statement fails.
-        intUpDateCNT = oraWrite(strSQL)
-
-        Return intUpDateCNT
+        Return oraWrite(strSQL)
 
     End Function
 

@@ -1,6 +1,6 @@
 Imports H0322MH
 
-''' <summary>J8 (new mode), J12, J13 and J15: starting a slip, line entry, cancel ticks and totals.</summary>
+''' <summary>New mode: starting a slip, line entry, cancel ticks and totals.</summary>
 <Collection("UI")>
 Public Class GridTests
     Implements IDisposable

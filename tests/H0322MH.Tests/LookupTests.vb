@@ -1,6 +1,6 @@
 Imports H0322MH
 
-''' <summary>J16 master lookups, the calendar of J7 and J19 the staff change.</summary>
+''' <summary>Master lookups, the calendar and the staff change.</summary>
 <Collection("UI")>
 Public Class LookupTests
     Implements IDisposable

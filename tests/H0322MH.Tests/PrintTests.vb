@@ -1,6 +1,6 @@
 Imports H0322MH
 
-''' <summary>J17 and J18: printing the marked or the loaded slip (F9) and clearing the print marks (F15).</summary>
+''' <summary>Printing the marked or the loaded slip (F9) and clearing the print marks (F15).</summary>
 <Collection("UI")>
 Public Class PrintTests
     Implements IDisposable

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports H0322MH
 
-''' <summary>J20: the settings dialog (F17 = Shift+F5) for the header fields.</summary>
+''' <summary>The settings dialog (F17 = Shift+F5) for the header fields.</summary>
 <Collection("UI")>
 Public Class SettingsTests
     Implements IDisposable

@@ -1,6 +1,6 @@
 Imports H0322MH
 
-''' <summary>J8 (change and delete mode), J9, J10 and J11: loading a purchase slip or an order slip.</summary>
+''' <summary>Change and delete mode: loading a purchase slip or an order slip.</summary>
 <Collection("UI")>
 Public Class SlipLoadTests
     Implements IDisposable
@@ -118,7 +118,7 @@ Public Class SlipLoadTests
         Assert.Equal(0, Run(Function() DirectCast(dlg.Controls.Find("dgvList", True)(0), DataGridView).RowCount))
     End Sub
 
-    ''' <summary>Issue 6 item 6: order lines look up their tag under their order line number.</summary>
+    ''' <summary>Order lines look up their tag under their order line number.</summary>
     <Fact>
     Public Sub OrderSlip_ShowsTheTagOfEachOrderLine()
         mfrm = Open("INSERT INTO TAGTR (KAISYA, S_DATE, TENPO, DENPNO, KUBN, SIIRE, DENP, SEQ, GYO, MGYO, LABELNO, KOSU)" &

@@ -1,6 +1,6 @@
 Imports H0322MH
 
-''' <summary>J14: F12 registers a new slip (with new products, set components, tags, order links and product dates), a change and a delete.</summary>
+''' <summary>F12 registers a new slip (with new products, set components, tags, order links and product dates), a change and a delete.</summary>
 <Collection("UI")>
 Public Class SlipSaveTests
     Implements IDisposable

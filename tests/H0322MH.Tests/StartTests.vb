@@ -1,7 +1,7 @@
 Imports System.IO
 Imports H0322MH
 
-''' <summary>J1 to J7: start, exit, clear, modes and the header fields.</summary>
+''' <summary>Start, exit, clear, modes and the header fields.</summary>
 <Collection("UI")>
 Public Class StartTests
     Implements IDisposable
