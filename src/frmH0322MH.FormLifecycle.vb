@@ -16,12 +16,12 @@ Partial Public Class frmH0322MH
     ''' <summary>
     ''' 25 elements, 0 to 24. Index 0 is never used.
     ''' </summary>
-    Private mblnFkeyUse() As Boolean = New Boolean(24) {}           'F1～F24
+    Private mblnFkeyUse() As Boolean = New Boolean(C_MAX_Fkey) {}           'F1～F24
 
     ''' <summary>
     ''' 13 slots, 0 to 12.
     ''' </summary>
-    Private mctrlKey() As Control = New Control(12) {}              '画面（ヘッダー部）項目の保持（利用者用の転送で使用）
+    Private mctrlKey() As Control = New Control(C_MAX_項目) {}              '画面（ヘッダー部）項目の保持（利用者用の転送で使用）
     Private mint総合計額 As Integer = 0
     Private mblnDoubleAction As Boolean = False
 
@@ -215,7 +215,7 @@ Partial Public Class frmH0322MH
 
         ' 99999 means the store is not fixed, and the own store is shown. Otherwise the fixed store
         ' is shown and the store fields are locked.
-        If gintIni処理店舗 <> 99999 Then
+        If gintIni処理店舗 <> C_本部店舗 Then
             txtTenpo.Text = gintIni処理店舗.ToString
             txtTenpo.Enabled = False
             lblTenpoNM.Text = fncGetNM_MyTable(gdtbTENPO, gintIni処理店舗)
@@ -292,7 +292,7 @@ Partial Public Class frmH0322MH
 
 
 
-        For intI = 1 To 24
+        For intI = 1 To C_MAX_Fkey
 
             CntFP.mcntFPintF_FUNC(intI) = mblnFkeyUse(intI)
 
@@ -339,7 +339,7 @@ Partial Public Class frmH0322MH
                     .pnlKey.Enabled = True
                 End If
 
-                If gintIni処理店舗 = 99999 Then
+                If gintIni処理店舗 = C_本部店舗 Then
                     If .txtTenpo.Enabled = False Then
                         .txtTenpo.Enabled = True
                     End If
@@ -388,19 +388,19 @@ Partial Public Class frmH0322MH
             '8 エクセル取込
             '11 伝票検索
 
-            mblnFkeyUse(1) = True
-            mblnFkeyUse(3) = True
-            mblnFkeyUse(6) = True
-            mblnFkeyUse(7) = True
-            mblnFkeyUse(8) = True
-            mblnFkeyUse(9) = True
-            mblnFkeyUse(11) = True
+            mblnFkeyUse(F終了) = True
+            mblnFkeyUse(F中止) = True
+            mblnFkeyUse(F新規) = True
+            mblnFkeyUse(F変更) = True
+            mblnFkeyUse(F削除) = True
+            mblnFkeyUse(F印刷) = True
+            mblnFkeyUse(F検索) = True
             '13 発注書作成
-            mblnFkeyUse(12) = False
-            mblnFkeyUse(13) = True
+            mblnFkeyUse(F実行) = False
+            mblnFkeyUse(F担当) = True
             '17 設定
-            mblnFkeyUse(17) = True
-            mblnFkeyUse(5) = False
+            mblnFkeyUse(F設定) = True
+            mblnFkeyUse(Fフリー) = False
 
             ' The flags take effect only when they are pushed to the panel here, so they must be
             ' set first.
@@ -476,12 +476,12 @@ Partial Public Class frmH0322MH
             ' F1, F3 and F13 switch off the text box exit check and set the cancel flag before the
             ' key is handled.
             Select Case intI
-                Case 1, 3, 13
+                Case F終了, F中止, F担当
                     NnsTextBox.NnsTextBox.NnsExitCheckSh = False
                     mblnChk_Cancel = True          '0:ｷｬﾝｾﾙ可 1:ｷｬﾝｾﾙ不可
 
 
-                Case 12
+                Case F実行
 
             End Select
         End If

@@ -11,7 +11,7 @@ Partial Public Class frmH0322MH
     Private Function fncCheckSet_MrsValue(sender As Object, e As GrapeCity.Win.MultiRow.CellValidatingEventArgs) As Integer
         ' Grid rows are 0-based but gudtMeisai is read at intMROW + 1 throughout, so data row n
         ' sits at index n + 1.
-        Dim intMROW As Integer = CType(mrsMeisai.CurrentRow, GrapeCity.Win.MultiRow.Section).Index
+        Dim intMROW As Integer = mrsMeisai.CurrentRow.Index
 
         Dim strVALUE As String = Trim(e.FormattedValue)
         Dim strMSG As String = ""
@@ -135,11 +135,11 @@ Partial Public Class frmH0322MH
                 Return 0
             Else
                 ' An unchanged positive department skips the master read. Zero outside the last
-                ' row still goes to fncCell_ITEM and is refused there if not registered.
+                ' row still goes to fncCell_BUMON and is refused there if not registered.
                 If gudtMeisai(intMROW + 1).intBUMON = intBUMON And 0 < intBUMON Then
                     Return 0
                 Else
-                    If fncCell_ITEM(intMROW, intBUMON) <> 0 Then
+                    If fncCell_BUMON(intMROW, intBUMON) <> 0 Then
                         Return -1
                     End If
                 End If
@@ -380,13 +380,10 @@ Partial Public Class frmH0322MH
     ''' </summary>
     Private Function fncCell_HINBAN(ByVal intMRow As Integer, ByVal strHINBAN As String, _
                                     ByVal blnFromHINBAN As Boolean) As Integer
-        Dim errmsg As String = ""
-        Dim intWk As Integer
 
         ' Full-width codes are refused. This message ignores mblnChk_Cancel.
         If fncCheck_2ByteStr(strHINBAN) Then
-            errmsg = "全角文字は使用出来ません。"
-            MessageBox.Show(errmsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            MessageBox.Show("全角文字は使用出来ません。", "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Return -1
         End If
 
@@ -398,8 +395,7 @@ Partial Public Class frmH0322MH
         ' The code is stored before CheckHinban. Only result 1 runs the tax and lock steps, and
         ' any other result still returns 0.
         gudtMeisai(intMRow + 1).strHINBAN = strHINBAN
-        intWk = CheckHinban(strHINBAN, intMRow)
-        If intWk = 1 Then
+        If CheckHinban(strHINBAN, intMRow) = 1 Then
             ' Tax class 9 is replaced by the department master's purchase tax class; an unknown
             ' department refuses the row.
             If gudtMeisai(intMRow + 1).intTAXKUBN = 9 Then
@@ -411,8 +407,7 @@ Partial Public Class frmH0322MH
                 If gobjBumon.fnc部門_get() = True Then
                     gudtMeisai(intMRow + 1).intTAXKUBN = gobjBumon.mudtBUMON(0).mintSIRTAX
                 Else
-                    errmsg = "該当の部門コードの登録がありません。"
-                    MessageBox.Show(errmsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    MessageBox.Show("該当の部門コードの登録がありません。", "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Return -1
                 End If
             End If
@@ -442,7 +437,7 @@ Partial Public Class frmH0322MH
     ''' <summary>
     ''' Returns 0 when the department is accepted and -1 otherwise.
     ''' </summary>
-    Private Function fncCell_ITEM(ByVal intMRow As Integer, ByVal intBUMON As Integer) As Integer
+    Private Function fncCell_BUMON(ByVal intMRow As Integer, ByVal intBUMON As Integer) As Integer
         Dim intWk As Integer = -1
         Dim intSIRTAX As Integer
 

@@ -24,9 +24,7 @@ Partial Public Class frmH0322MH
 
         '最大行チェック
         If gintMAX仕入伝票行 <= e.RowIndex Then
-            Dim strMsg As String
-            strMsg = "登録は最大 " & gintMAX仕入伝票行 & "行までです。  追加出来ません。"
-            MessageBox.Show(strMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            MessageBox.Show("登録は最大 " & gintMAX仕入伝票行 & "行までです。  追加出来ません。", "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             SelectionActions.MoveToPreviousRow.Execute(mrsMeisai)
         End If
 
@@ -114,7 +112,6 @@ Partial Public Class frmH0322MH
         ' index.
         If (Me.mrsMeisai.CurrentRow Is Nothing) Then Exit Sub
 
-        Dim ovj As Object
         Dim intRow As Integer
 
         Debug.WriteLine(e.KeyCode)
@@ -124,7 +121,7 @@ Partial Public Class frmH0322MH
             Case Keys.Left, Keys.Right, Keys.Up, Keys.Down  'NumericのUpDownの矢印ｷｰにて動作しないように対応
 
             Case Keys.Add, Keys.Oemplus    '+キー
-                intRow = DirectCast(Me.mrsMeisai.CurrentRow, GrapeCity.Win.MultiRow.Section).Index
+                intRow = Me.mrsMeisai.CurrentRow.Index
                 ' The + key copies the row above only on the JAN cell, not on the first row, and
                 ' only while this row's quantity and the typed JAN are both 0. The copied row then
                 ' has its quantity and JAN cleared, so one has to be entered again.
@@ -149,7 +146,7 @@ Partial Public Class frmH0322MH
                 ' row and the totals.
                 If -1 < fncShowMaster(sender, False) Then
                     e.Handled = True
-                    Call subDisp_MeisaiArray(DirectCast(Me.mrsMeisai.CurrentRow, GrapeCity.Win.MultiRow.Section).Index)
+                    Call subDisp_MeisaiArray(Me.mrsMeisai.CurrentRow.Index)
                     Call subTotal_Mrs(True)
                 End If
 
@@ -161,7 +158,7 @@ Partial Public Class frmH0322MH
     ''' </summary>
     Private Sub EditingControl_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
         If -1 < fncShowMaster(sender, True) Then
-            Call subDisp_MeisaiArray(DirectCast(Me.mrsMeisai.CurrentRow, GrapeCity.Win.MultiRow.Section).Index)
+            Call subDisp_MeisaiArray(Me.mrsMeisai.CurrentRow.Index)
             Call subTotal_Mrs(True)
         End If
     End Sub
@@ -179,7 +176,7 @@ Partial Public Class frmH0322MH
             Return intRet
         End If
         'ポイント部
-        Dim Row As Integer = DirectCast(Me.mrsMeisai.CurrentRow, GrapeCity.Win.MultiRow.Section).Index
+        Dim Row As Integer = Me.mrsMeisai.CurrentRow.Index
 
         Select Case Me.mrsMeisai.CurrentCell.Name
             Case "JAN"
@@ -222,7 +219,7 @@ Partial Public Class frmH0322MH
                 Dim strProcess As String
                 Dim objJanList As frmJanList
 
-                intMaker = gudtMeisai(DirectCast(Me.mrsMeisai.CurrentRow, GrapeCity.Win.MultiRow.Section).Index + 1).intMAKER
+                intMaker = gudtMeisai(Me.mrsMeisai.CurrentRow.Index + 1).intMAKER
                 strSQL = MakeSQLJanList(strHinban, intMaker)
                 dtHACY = New DataTable
                 lngJAN = 0
@@ -320,7 +317,7 @@ Partial Public Class frmH0322MH
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub mrsMeisai_CellValidating(ByVal sender As Object, ByVal e As GrapeCity.Win.MultiRow.CellValidatingEventArgs) Handles mrsMeisai.CellValidating
-        Dim mintRow As Integer = DirectCast(Me.mrsMeisai.CurrentRow, GrapeCity.Win.MultiRow.Section).Index
+        Dim mintRow As Integer = Me.mrsMeisai.CurrentRow.Index
 
         ' 0 means the value was accepted. 1 and any other result mean it was rejected.
         Select Case fncCheckSet_MrsValue(sender, e)

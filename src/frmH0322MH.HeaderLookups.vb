@@ -4,7 +4,6 @@ Option Explicit On
 Partial Public Class frmH0322MH
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents txtNorrotraDummy As System.Windows.Forms.TextBox
 
 #Region "フィールド"
 #End Region
@@ -63,22 +62,22 @@ Partial Public Class frmH0322MH
     Private Sub subInit_KeyControl(ByVal bln初期化 As Boolean)
         Dim i As Integer
 
-        For i = 2 To 12
+        For i = KeyCtrl.区分 To C_MAX_項目
             If 0 < gudt項目(i).intInit Or bln初期化 = True Then
                 ' Raised while values are written, so that fncGetNM, if reached from the change,
                 ' returns at once without a lookup or a focus move; cleared again after the loop.
                 mblnChk_Cancel = True
 
                 Select Case i
-                    Case 2
+                    Case KeyCtrl.区分
                         cboKUBUN.SelectedIndex = CInt(gudt項目(i).strNewSet)
-                    Case 3
+                    Case KeyCtrl.委託仕入
                         ' A hidden check box always stays unchecked, whatever the default says.
                         chkItaku.Checked = CBool(gudt項目(i).strNewSet) And chkItaku.Visible
-                    Case 4
+                    Case KeyCtrl.伝票印刷
                         chkPrint.Checked = CBool(gudt項目(i).strNewSet) And chkPrint.Visible
-                    Case 5
-                        If gintIni処理店舗 <> 99999 Then
+                    Case KeyCtrl.店舗
+                        If gintIni処理店舗 <> C_本部店舗 Then
                             mctrlKey(i).Text = gintIni処理店舗.ToString
                             lblTenpoNM.Text = fncGetNM_MyTable(gdtbTENPO, gintIni処理店舗)
                         Else
@@ -87,16 +86,16 @@ Partial Public Class frmH0322MH
                             mctrlKey(i).Text = gintIni店舗.ToString
                             lblTenpoNM.Text = fncGetNM_MyTable(gdtbTENPO, gintIni店舗)
                         End If
-                    Case 6
+                    Case KeyCtrl.仕入先
                         mctrlKey(i).Text = gudt項目(i).strNewSet
                         lblSiireNM.Text = ""
                         ' A new supplier default clears both the supplier name and the total, so
                         ' neither shows values from the previous slip.
                         lblSOUGAKU.Text = ""
-                    Case 8
+                    Case KeyCtrl.担当者
                         mctrlKey(i).Text = glngIni担当者.ToString
                         lblTantoNM.Text = fncGetNM_MyTable(gdtbTANTO, glngIni担当者)
-                    Case 9, 10
+                    Case KeyCtrl.処理日付, KeyCtrl.伝票日付
                         ' A default of 0 leaves the date blank; any other value fills in today's
                         ' date as yyyy/MM/dd.
                         If 0 = fncCheck_CInt(gudt項目(i).strNewSet) Then
@@ -117,20 +116,20 @@ Partial Public Class frmH0322MH
     Private Sub subSetFocus_KeyControl()
         Dim i As Integer
         mblnChk_Cancel = True
-        For i = 2 To 12
+        For i = KeyCtrl.区分 To C_MAX_項目
             ' Focus goes to the first index with intFocus above 0; if that control is disabled the
             ' supplier field (index 6) takes it, and with no such index focus returns to index 2.
             If 0 < gudt項目(i).intFocus Then
                 If mctrlKey(i).Enabled Then
                     mctrlKey(i).Focus()
                 Else
-                    mctrlKey(6).Focus()
+                    mctrlKey(KeyCtrl.仕入先).Focus()
                 End If
                 mblnChk_Cancel = False
                 Exit Sub
             End If
         Next
-        mctrlKey(2).Focus()    '全て移動完了
+        mctrlKey(KeyCtrl.区分).Focus()    '全て移動完了
 
         mblnChk_Cancel = False
     End Sub
@@ -141,20 +140,20 @@ Partial Public Class frmH0322MH
 
         ' Index 7 is never checked for empty. Only the first empty field in order 5, 6, 8, 9, 10,
         ' 11 is reported; an empty index 12 ends the loop with no message.
-        For i = 5 To 12
-            If i = 7 OrElse mctrlKey(i).Text <> "" Then Continue For
+        For i = KeyCtrl.店舗 To KeyCtrl.発注伝番
+            If i = KeyCtrl.備考 OrElse mctrlKey(i).Text <> "" Then Continue For
             Select Case i
-                Case 5
+                Case KeyCtrl.店舗
                     strMSG = "店舗番号の入力がありません"
-                Case 6
+                Case KeyCtrl.仕入先
                     strMSG = "仕入先の入力がありません"
-                Case 8
+                Case KeyCtrl.担当者
                     strMSG = "担当者の入力がありません"
-                Case 9
+                Case KeyCtrl.処理日付
                     strMSG = "処理日の入力がありません"
-                Case 10
+                Case KeyCtrl.伝票日付
                     strMSG = "伝票日付の入力がありません"
-                Case 11
+                Case KeyCtrl.伝票番号
                     strMSG = "伝票番号の入力がありません"
             End Select
             Exit For
@@ -172,24 +171,24 @@ Partial Public Class frmH0322MH
         ' message.
         If "未登録" = fncGetNM_MyTable(gdtbTENPO, CInt(txtTenpo.Text)) Then
             strMSG = "店舗番号の登録がありません"
-            i = 5
+            i = KeyCtrl.店舗
         End If
         If strMSG = "" AndAlso "未登録" = fncGetNM_MyTable(gdtbSIIRE, CInt(txtSiire.Text)) Then
             strMSG = "仕入先の登録がありません"
-            i = 6
+            i = KeyCtrl.仕入先
         End If
         ' For gintJan1Type 1 or 3 a supplier code above 999, such as 1000, is rejected.
         If gintJan1Type = 1 AndAlso Val(txtSiire.Text) > 999 Then
             strMSG = "仕入先は ３桁 までです"
-            i = 6
+            i = KeyCtrl.仕入先
         End If
         If gintJan1Type = 3 AndAlso Val(txtSiire.Text) > 999 Then
             strMSG = "仕入先は ３桁 までです"
-            i = 6
+            i = KeyCtrl.仕入先
         End If
         If strMSG = "" AndAlso "未登録" = fncGetNM_MyTable(gdtbTANTO, CInt(txtTanto.Text)) Then
             strMSG = "担当者番号の登録がありません"
-            i = 8
+            i = KeyCtrl.担当者
         End If
 
         If strMSG <> "" Then
@@ -199,7 +198,7 @@ Partial Public Class frmH0322MH
         End If
 
         ' A slip number of 0 fails the check with no message and no focus move.
-        If CInt(mctrlKey(11).Text.Trim) = 0 Then
+        If CInt(mctrlKey(KeyCtrl.伝票番号).Text.Trim) = 0 Then
             Return False
         End If
         Return True
@@ -231,7 +230,6 @@ Partial Public Class frmH0322MH
 
         Dim mctrl As Control                                'クリックされたボタンインスタンス
         Dim intIndex As Integer
-        Dim bakColor As System.Drawing.Color                'クリックされたコントロール
 
         '値セット中はパス
         If gblnFlgGuidMsg残す = True Then
@@ -262,12 +260,10 @@ PassGuidMsg:
 
     Private Sub chk_Leave(ByVal sender As Object, ByVal e As System.EventArgs) _
          Handles chkItaku.Leave, chkPrint.Leave
-        Dim bakColor As System.Drawing.Color                'クリックされたコントロール
         Dim mctrl As Control                                'クリックされたボタンインスタンス
         mctrl = CType(sender, Control)
         '色を変える
-        bakColor = Color.Transparent
-        mctrl.BackColor = bakColor
+        mctrl.BackColor = Color.Transparent
 
     End Sub
 #End Region
@@ -511,7 +507,7 @@ PassGuidMsg:
         End If
     End Sub
 
-    Private Sub txtNorrotraDummy_Enter(sender As Object, e As EventArgs) Handles txtKaiseiDummy.Enter
+    Private Sub txtKaiseiDummy_Enter(sender As Object, e As EventArgs) Handles txtKaiseiDummy.Enter
         If gbln開成商事 Then
             txtDDate.Text = txtSDate.Text
         End If
