@@ -19,32 +19,32 @@ Partial Public Class frmH0322MH
     Private Sub CntFP_cntFkey_Down(ByVal e As Integer) Handles CntFP.cntFkey_Down
         Dim frmPW As FrmPassWard.frmPassW = Nothing
 
-        Dim frmXML As frmH0322MH_設定
+        Dim frm設定 As frmH0322MH_設定
         Dim strSQL As String = ""
 
         Select Case e
-            Case 1  '終了処理
+            Case F終了  '終了処理
                 Call Me.Close()
 
-            Case 3  '初期化
+            Case F中止  '初期化
                 Call sub画面初期化(False)
                 Me.CntFP.mcntFPstrMsg = ""
                 Call Me.CntFP.cntsubFP_Disp(5)
                 Call subSetFocus_KeyControl()
 
-            Case 5  '検索
+            Case Fフリー  '検索
             'Do Nothing
-            Case 6  '新規
+            Case F新規  '新規
                 Call subInit_KeyControl(True)
                 genmMode = 処理Mode.新規
                 Call sub処理区分画面設定(genmMode)
                 Me.txtDenp.Text = ""
-                mblnFkeyUse(11) = True
+                mblnFkeyUse(F検索) = True
                 Call subFkey_Function()
                 Call subSetFocus_KeyControl()
 
 
-            Case 7  '更新
+            Case F変更  '更新
                 If gintIni伝票変更Pass > 0 Then
                     frmPW = New FrmPassWard.frmPassW
                     frmPW.ShowDialog()
@@ -55,11 +55,11 @@ Partial Public Class frmH0322MH
                 If gintIni伝票変更Pass = 0 OrElse frmPW.DialogResult = System.Windows.Forms.DialogResult.Yes Then
                     genmMode = 処理Mode.変更
                     Call sub処理区分画面設定(genmMode)
-                    mblnFkeyUse(11) = True
+                    mblnFkeyUse(F検索) = True
                     Call subFkey_Function()
                     Call subSetFocus_KeyControl()
                 End If
-            Case 8  '削除
+            Case F削除  '削除
                 If gintIni伝票削除Pass > 0 Then
                     frmPW = New FrmPassWard.frmPassW
                     frmPW.ShowDialog()
@@ -69,13 +69,13 @@ Partial Public Class frmH0322MH
                 If gintIni伝票削除Pass = 0 OrElse frmPW.DialogResult = System.Windows.Forms.DialogResult.Yes Then
                     genmMode = 処理Mode.削除
                     Call sub処理区分画面設定(genmMode)
-                    mblnFkeyUse(11) = True
+                    mblnFkeyUse(F検索) = True
                     Call subFkey_Function()
                     Call subSetFocus_KeyControl()
 
                 End If
 
-            Case 9  '印刷
+            Case F印刷  '印刷
                 Dim intKubun As Integer    '伝票区分
                 intKubun = Me.cboKUBUN.SelectedIndex + 1
                 If intKubun > 2 Then
@@ -88,9 +88,7 @@ Partial Public Class frmH0322MH
                     ' New mode prints by store instead.
                     If Me.mrsMeisai.RowCount < 1 Then
                         '印刷対象データがない場合はメッセージ表示して元の画面に戻ります。
-                        Dim strMsg As String
-                        strMsg = "印刷する伝票データを検索、選択し、 表示してから行います。"
-                        MessageBox.Show(strMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                        MessageBox.Show("印刷する伝票データを検索、選択し、 表示してから行います。", "確認", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         Exit Sub
                     End If
                     strSQL = fncMakeNowSQL()
@@ -110,14 +108,14 @@ Partial Public Class frmH0322MH
                 Me.CntFP.mcntFPstrMsg = ""
                 Me.CntFP.cntsubFP_Disp(5)
                 Call subSetFocus_KeyControl()
-            Case 11 '実行
+            Case F検索 '検索
                 '*** 検索処理に分岐
-                Dim DenpNo As Integer = 0
+                Dim intS_DATE As Integer = 0
                 ' New mode loads a purchase order to build the slip from. The other modes load the
                 ' existing purchase slip.
-                If fnc検索_FrmDENP_GET(genmMode, DenpNo) = True Then
+                If fnc検索_FrmDENP_GET(genmMode, intS_DATE) = True Then
                     If genmMode = 処理Mode.新規 Then
-                        If fncGet_1発注伝票(DenpNo, 0) = True Then
+                        If fncGet_1発注伝票(intS_DATE, 0) = True Then
                             Call subDisp_1発注伝票()
                         End If
                     Else
@@ -127,9 +125,8 @@ Partial Public Class frmH0322MH
                     End If
                 End If
 
-            Case 12 '確定
+            Case F実行 '実行
                 '*** 登録処理
-                Dim ret As Boolean
                 ' The flag is set inside fnc実行処理 before any check, and is cleared below after
                 ' every return, failed or not. A repeated F12 is ignored only while a run is in
                 ' progress.
@@ -142,8 +139,7 @@ Partial Public Class frmH0322MH
                     CntFP.Focus()              'フォーカス取得
                     lblTDkei.ForeColor = Color.Black
                     lblTDkei.Refresh()
-                    ret = fnc実行処理(genmMode)
-                    If ret = True Then
+                    If fnc実行処理(genmMode) = True Then
                         If genmMode = 処理Mode.新規 Then
                             Me.txtDenp.Text = ""
                             Me.txtDenp.Refresh()
@@ -156,30 +152,26 @@ Partial Public Class frmH0322MH
                 End If
 
 
-            Case 13 '照会
+            Case F担当 '照会
                 mblnChk_Cancel = False
                 fnc検索ByMasterGet(-14, Nothing)
                 Call Me.CntFP.cntsubFP_Disp(1)
                 Call subSetFocus_KeyControl()
 
-            Case 15 '戻る
+            Case F印刷ｸﾘｱ '印刷ｸﾘｱ
                 Dim strMsg As String
-                Dim strTitle As String
                 Dim result As DialogResult
                 'メッセージ表示
-                Dim blnResult As Boolean
                 ' The default button is No (Button2), so pressing Enter leaves the print flags
                 ' unchanged.
                 strMsg = "伝票印刷対象となっているデータを" & vbCrLf & "　　印刷対象外に変更します。よろしいですか？"
-                strTitle = "確認"
-                result = MessageBox.Show(strMsg, strTitle, _
+                result = MessageBox.Show(strMsg, "確認", _
                                         MessageBoxButtons.YesNo, _
                                         MessageBoxIcon.Question, _
                                         MessageBoxDefaultButton.Button2)
 
                 If result = DialogResult.Yes Then
-                    blnResult = fncUpdatePrintFlg(Me.CntFP)
-                    If blnResult Then
+                    If fncUpdatePrintFlg(Me.CntFP) Then
                         Me.CntFP.mcntFPstrMsg = " 伝票印刷対象データを対象外に変更しました"
                     Else
                         Me.CntFP.mcntFPstrMsg = " 印刷済フラグの更新処理に失敗しました"
@@ -190,21 +182,21 @@ Partial Public Class frmH0322MH
 
                 Call Me.CntFP.cntsubFP_Disp(1)
 
-            Case 17 '設定
+            Case F設定 '設定
                 ' 共有パラメータを設定します。
 
-                frmXML = New frmH0322MH_設定
-                frmXML.ShowDialog()
+                frm設定 = New frmH0322MH_設定
+                frm設定.ShowDialog()
                 ' Only Yes saves. The order matters: the file is written before it is re-read, so
                 ' the screen is rebuilt from the new settings.
-                If frmXML.DialogResult = Windows.Forms.DialogResult.Yes Then
+                If frm設定.DialogResult = Windows.Forms.DialogResult.Yes Then
                     Call subSaveMyXML()
                     Call subXml_画面定義_Read()
                     Call subXml_to_項目Data()
                     Call sub画面項目セット処理()
                     Call sub画面初期化(True)
                 End If
-                frmXML = Nothing
+                frm設定 = Nothing
                 Call Me.CntFP.cntsubFP_Disp(1)
                 Call subSetFocus_KeyControl()
 
@@ -224,17 +216,17 @@ Partial Public Class frmH0322MH
 
         ' gudt項目 entries 2 to 12 each map to one fixed XML field. Changing an index moves a
         ' setting to another field.
-        mXml画面定義.Xml区分 = fncMake1Line(gudt項目(2))
-        mXml画面定義.Xml委託仕入 = fncMake1Line(gudt項目(3))
-        mXml画面定義.Xml伝票印刷 = fncMake1Line(gudt項目(4))
-        mXml画面定義.Xml店舗 = fncMake1Line(gudt項目(5))
-        mXml画面定義.Xml仕入先 = fncMake1Line(gudt項目(6))
-        mXml画面定義.Xml備考 = fncMake1Line(gudt項目(7))
-        mXml画面定義.Xml担当者 = fncMake1Line(gudt項目(8))
-        mXml画面定義.Xml処理日付 = fncMake1Line(gudt項目(9))
-        mXml画面定義.Xml伝票日付 = fncMake1Line(gudt項目(10))
-        mXml画面定義.Xml伝票番号 = fncMake1Line(gudt項目(11))
-        mXml画面定義.Xml発注伝番 = fncMake1Line(gudt項目(12))
+        mXml画面定義.Xml区分 = fncMake1Line(gudt項目(KeyCtrl.区分))
+        mXml画面定義.Xml委託仕入 = fncMake1Line(gudt項目(KeyCtrl.委託仕入))
+        mXml画面定義.Xml伝票印刷 = fncMake1Line(gudt項目(KeyCtrl.伝票印刷))
+        mXml画面定義.Xml店舗 = fncMake1Line(gudt項目(KeyCtrl.店舗))
+        mXml画面定義.Xml仕入先 = fncMake1Line(gudt項目(KeyCtrl.仕入先))
+        mXml画面定義.Xml備考 = fncMake1Line(gudt項目(KeyCtrl.備考))
+        mXml画面定義.Xml担当者 = fncMake1Line(gudt項目(KeyCtrl.担当者))
+        mXml画面定義.Xml処理日付 = fncMake1Line(gudt項目(KeyCtrl.処理日付))
+        mXml画面定義.Xml伝票日付 = fncMake1Line(gudt項目(KeyCtrl.伝票日付))
+        mXml画面定義.Xml伝票番号 = fncMake1Line(gudt項目(KeyCtrl.伝票番号))
+        mXml画面定義.Xml発注伝番 = fncMake1Line(gudt項目(KeyCtrl.発注伝番))
 
         objSerializer.Serialize(objStreamWriter, mXml画面定義)
         objStreamWriter.Close()
@@ -270,7 +262,7 @@ Partial Public Class frmH0322MH
                 Me.txtH_Denp.Enabled = False
                 ' In change mode the print box takes the configured default only while it is
                 ' visible. A hidden box always ends up unchecked.
-                Me.chkPrint.Checked = gudt項目(4).strNewSet And Me.chkPrint.Visible    '変更の時 印刷チェックを見えるときのみ設定
+                Me.chkPrint.Checked = gudt項目(KeyCtrl.伝票印刷).strNewSet And Me.chkPrint.Visible    '変更の時 印刷チェックを見えるときのみ設定
 
 
             Case 処理Mode.削除
@@ -307,29 +299,29 @@ Partial Public Class frmH0322MH
 
         Select Case enmMode
             Case 処理Mode.新規
-                Me.mblnFkeyUse(1) = False
-                Me.mblnFkeyUse(3) = True
-                Me.mblnFkeyUse(5) = False
-                Me.mblnFkeyUse(6) = False
-                Me.mblnFkeyUse(7) = False
-                Me.mblnFkeyUse(8) = False
-                Me.mblnFkeyUse(9) = False
-                Me.mblnFkeyUse(11) = False
-                Me.mblnFkeyUse(12) = True
-                Me.mblnFkeyUse(13) = False
-                Me.mblnFkeyUse(17) = False
+                Me.mblnFkeyUse(F終了) = False
+                Me.mblnFkeyUse(F中止) = True
+                Me.mblnFkeyUse(Fフリー) = False
+                Me.mblnFkeyUse(F新規) = False
+                Me.mblnFkeyUse(F変更) = False
+                Me.mblnFkeyUse(F削除) = False
+                Me.mblnFkeyUse(F印刷) = False
+                Me.mblnFkeyUse(F検索) = False
+                Me.mblnFkeyUse(F実行) = True
+                Me.mblnFkeyUse(F担当) = False
+                Me.mblnFkeyUse(F設定) = False
             Case 処理Mode.変更, 処理Mode.削除
-                Me.mblnFkeyUse(1) = False
-                Me.mblnFkeyUse(3) = True
-                Me.mblnFkeyUse(5) = False
-                Me.mblnFkeyUse(6) = False
-                Me.mblnFkeyUse(7) = False
-                Me.mblnFkeyUse(8) = False
-                Me.mblnFkeyUse(9) = True
-                Me.mblnFkeyUse(11) = False
-                Me.mblnFkeyUse(12) = True
-                Me.mblnFkeyUse(13) = False
-                Me.mblnFkeyUse(17) = False
+                Me.mblnFkeyUse(F終了) = False
+                Me.mblnFkeyUse(F中止) = True
+                Me.mblnFkeyUse(Fフリー) = False
+                Me.mblnFkeyUse(F新規) = False
+                Me.mblnFkeyUse(F変更) = False
+                Me.mblnFkeyUse(F削除) = False
+                Me.mblnFkeyUse(F印刷) = True
+                Me.mblnFkeyUse(F検索) = False
+                Me.mblnFkeyUse(F実行) = True
+                Me.mblnFkeyUse(F担当) = False
+                Me.mblnFkeyUse(F設定) = False
         End Select
         Call subFkey_Function()
 
@@ -349,7 +341,6 @@ Partial Public Class frmH0322MH
         ' The error flag starts set, and only subTANTO_OK clears it. Every failure path therefore
         ' leaves it True.
         mblnERR_On = True   '担当者マスター取得Flg
-        Dim ret As Boolean
         Dim lngTANTO As Long
         Dim strMsg As String
         ' mblnChk_Cancel skips the check for one call only, because it is always reset at the end.
@@ -357,8 +348,7 @@ Partial Public Class frmH0322MH
             lngTANTO = CntHP.mcntHP_NAME(8)
             gobjTanto.mintKAISYA = gintIni会社
             gobjTanto.mlngCD = lngTANTO
-            ret = gobjTanto.fncTANTO_Check
-            If ret = True Then
+            If gobjTanto.fncTANTO_Check = True Then
                 If blnCheck = False Then
                     Call subTANTO_OK(lngTANTO)
                 Else
@@ -641,7 +631,7 @@ Partial Public Class frmH0322MH
     Private Sub txtGoukei_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtGoukei.KeyDown
         ' Enter jumps to F12 only when the total is editable.
         If Me.txtGoukei.ReadOnly = False AndAlso e.KeyCode = Keys.Enter Then
-            Me.CntFP.cntsubFP_Focus(12)            'フォーカス取得
+            Me.CntFP.cntsubFP_Focus(F実行)            'フォーカス取得
         End If
     End Sub
     ''' <summary>
@@ -698,9 +688,9 @@ Partial Public Class frmH0322MH
     Private Function UpDate_Syohn() As String
         Dim strFukusu As String = ""
         Dim i As Integer
-        Dim intYMD_E As Integer
-        Dim intYMD_S As Integer
-        Dim intZenKosu As Decimal
+        Dim intSSDATE As Integer
+        Dim intESDATE As Integer
+        Dim decHKOSU As Decimal
 
         ' With the store lock on, the per-product data is read and written under store 0. This
         ' changes gobjSITZ.mudtKey after the slip is saved.
@@ -717,7 +707,7 @@ Partial Public Class frmH0322MH
             ' Rows ticked for deletion that have intGYO 0 are skipped: nothing is read or written
             ' for them.
             If gudtMeisai(i + 1).intchkDelete = 1 AndAlso gudtMeisai(i + 1).intGYO = 0 Then
-            ElseIf fncGet_SS_ES_DATE(gobjSITZ.mudtKey, gudtMeisai(i + 1).lngJAN, intYMD_E, intYMD_S, intZenKosu) Then
+            ElseIf fncGet_SS_ES_DATE(gobjSITZ.mudtKey, gudtMeisai(i + 1).lngJAN, intSSDATE, intESDATE, decHKOSU) Then
                 '現在の管理ファイルから取得
 
                 With gudtMeisai(i + 1)
@@ -727,33 +717,33 @@ Partial Public Class frmH0322MH
                     If gobjSITZ.mudtKey.intKUBN = 1 Or gobjSITZ.mudtKey.intKUBN = 11 Then
                         '区分 = 1(返品) = 11(委託返品)
                         If (genmMode = 処理Mode.削除 Or .intchkDelete = 1) Then
-                            intZenKosu = intZenKosu + .decZKOSU_Old        '消込のときは前回数量を加算
-                            intYMD_E = 999                                 'つまり消込(管理なし)
-                            intYMD_S = gobjSITZ.mudtKey.intS_DATE + 999
+                            decHKOSU = decHKOSU + .decZKOSU_Old            '消込のときは前回数量を加算
+                            intSSDATE = 999                                'つまり消込(管理なし)
+                            intESDATE = gobjSITZ.mudtKey.intS_DATE + 999
                         Else
-                            intZenKosu = intZenKosu - (.decKOSU - .decZKOSU_Old)    '数量の増減
+                            decHKOSU = decHKOSU - (.decKOSU - .decZKOSU_Old)        '数量の増減
                         End If
                     Else
                         '区分 = 0(通常) = 10(委託)
                         If (genmMode = 処理Mode.削除 Or .intchkDelete = 1) Then
-                            intZenKosu = intZenKosu - .decZKOSU_Old        '消込のときは前回数量を減算
-                            intYMD_E = 999                                 'つまり消込(管理なし)
-                            intYMD_S = gobjSITZ.mudtKey.intS_DATE + 999
+                            decHKOSU = decHKOSU - .decZKOSU_Old            '消込のときは前回数量を減算
+                            intSSDATE = 999                                'つまり消込(管理なし)
+                            intESDATE = gobjSITZ.mudtKey.intS_DATE + 999
                         Else
-                            intZenKosu = intZenKosu + (.decKOSU - .decZKOSU_Old)    '数量の増減
-                            intYMD_E = 999                                 'つまり消込(管理なし)
-                            intYMD_S = gobjSITZ.mudtKey.intS_DATE + 999
+                            decHKOSU = decHKOSU + (.decKOSU - .decZKOSU_Old)        '数量の増減
+                            intSSDATE = 999                                'つまり消込(管理なし)
+                            intESDATE = gobjSITZ.mudtKey.intS_DATE + 999
                         End If
                     End If
                     ' A zero intHSDate overrides the computed quantity with -99999 for the update
                     ' call.
                     If (.intHSDate = 0) Or (.intchkDelete = 1 And .intGYO = 0) Then  '変更（削除）後の商品スレーテーブルのHSDateが０の場合か'納品日の初期化
-                        intZenKosu = -99999
+                        decHKOSU = -99999
                     End If
 
                     ' Only a result of 1 counts as success. Any other result adds the JAN to the
                     ' failure list returned to the caller.
-                    If fncUpDate_SS_ES_DATE(gobjSITZ.mudtKey, gudtMeisai(i + 1).lngJAN, intYMD_E, intYMD_S, intZenKosu) <> 1 Then
+                    If fncUpDate_SS_ES_DATE(gobjSITZ.mudtKey, gudtMeisai(i + 1).lngJAN, intSSDATE, intESDATE, decHKOSU) <> 1 Then
                         strFukusu = strFukusu & gudtMeisai(i + 1).lngJAN.ToString & vbCrLf
                     End If
                 End With

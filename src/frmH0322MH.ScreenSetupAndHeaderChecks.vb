@@ -59,17 +59,17 @@ Partial Public Class frmH0322MH
 
             ' The mctrlKey index equals the gudt項目 index for the same control, so a new header
             ' field needs one number used in all three places.
-            .mctrlKey(2) = .cboKUBUN
-            .mctrlKey(3) = .chkItaku
-            .mctrlKey(4) = .chkPrint
-            .mctrlKey(5) = .txtTenpo
-            .mctrlKey(6) = .txtSiire
-            .mctrlKey(7) = .txtBiko
-            .mctrlKey(8) = .txtTanto
-            .mctrlKey(9) = .txtSDate
-            .mctrlKey(10) = .txtDDate
-            .mctrlKey(11) = .txtDenp
-            .mctrlKey(12) = .txtH_Denp
+            .mctrlKey(KeyCtrl.区分) = .cboKUBUN
+            .mctrlKey(KeyCtrl.委託仕入) = .chkItaku
+            .mctrlKey(KeyCtrl.伝票印刷) = .chkPrint
+            .mctrlKey(KeyCtrl.店舗) = .txtTenpo
+            .mctrlKey(KeyCtrl.仕入先) = .txtSiire
+            .mctrlKey(KeyCtrl.備考) = .txtBiko
+            .mctrlKey(KeyCtrl.担当者) = .txtTanto
+            .mctrlKey(KeyCtrl.処理日付) = .txtSDate
+            .mctrlKey(KeyCtrl.伝票日付) = .txtDDate
+            .mctrlKey(KeyCtrl.伝票番号) = .txtDenp
+            .mctrlKey(KeyCtrl.発注伝番) = .txtH_Denp
         End With
 
     End Sub
@@ -88,73 +88,73 @@ Partial Public Class frmH0322MH
 
             'Fｷｰ表示(共通)
             .mcntFPintF_FUNC(0) = True
-            .mcntFPintF_FUNC(1) = True
-            .mcntFPstrL_NAME(1) = "F1"
-            .mcntFPstrB_NAME(1) = "終了"
-            .mcntFPcolBColor(1) = Color.LightCoral
-            .mcntFPcolFColor(1) = Color.Black
-            .mcntFPintF_FUNC(3) = False
-            .mcntFPstrL_NAME(3) = "F3"
-            .mcntFPstrB_NAME(3) = "中止"
-            .mcntFPcolBColor(3) = Color.LightPink
-            .mcntFPcolFColor(3) = Color.Red
-            .mcntFPintF_FUNC(5) = False
-            .mcntFPstrL_NAME(5) = "F5"
-            .mcntFPstrB_NAME(5) = ""
-            .mcntFPcolBColor(5) = gcolBフリー     'フリー
-            .mcntFPcolFColor(5) = gcolFフリー     'フリー
-            .mcntFPintF_FUNC(6) = False
-            .mcntFPstrL_NAME(6) = "F6"
-            .mcntFPstrB_NAME(6) = "新規"
-            .mcntFPcolBColor(6) = gcolB新規    '新規
-            .mcntFPcolFColor(6) = gcolF新規    '新規
-            .mcntFPintF_FUNC(7) = False
-            .mcntFPstrL_NAME(7) = "F7"
-            .mcntFPstrB_NAME(7) = "変更"
-            .mcntFPcolBColor(7) = gcolB変更    '変更
-            .mcntFPcolFColor(7) = gcolF変更    '変更
-            .mcntFPintF_FUNC(8) = False
-            .mcntFPstrL_NAME(8) = "F8"
-            .mcntFPstrB_NAME(8) = "削除"
-            .mcntFPcolBColor(8) = gcolB削除    '削除
-            .mcntFPcolFColor(8) = gcolF削除    '削除
-            .mcntFPintF_FUNC(9) = False
-            .mcntFPstrL_NAME(9) = "F9"
-            .mcntFPstrB_NAME(9) = "印刷"
-            .mcntFPcolBColor(9) = gcolB印字
-            .mcntFPcolFColor(9) = gcolF印字
-            .mcntFPintF_FUNC(11) = False
-            .mcntFPstrL_NAME(11) = "F11"
-            .mcntFPstrB_NAME(11) = "検索"
-            .mcntFPcolBColor(11) = Color.LightGray            '検索
-            .mcntFPcolFColor(11) = Color.Black            '検索
-            .mcntFPintF_FUNC(12) = False
-            .mcntFPstrL_NAME(12) = "F12"
-            .mcntFPstrB_NAME(12) = "実行"
-            .mcntFPcolBColor(12) = Color.WhiteSmoke            '実行
-            .mcntFPcolFColor(12) = Color.DarkGreen            '実行
+            .mcntFPintF_FUNC(F終了) = True
+            .mcntFPstrL_NAME(F終了) = "F1"
+            .mcntFPstrB_NAME(F終了) = "終了"
+            .mcntFPcolBColor(F終了) = Color.LightCoral
+            .mcntFPcolFColor(F終了) = Color.Black
+            .mcntFPintF_FUNC(F中止) = False
+            .mcntFPstrL_NAME(F中止) = "F3"
+            .mcntFPstrB_NAME(F中止) = "中止"
+            .mcntFPcolBColor(F中止) = Color.LightPink
+            .mcntFPcolFColor(F中止) = Color.Red
+            .mcntFPintF_FUNC(Fフリー) = False
+            .mcntFPstrL_NAME(Fフリー) = "F5"
+            .mcntFPstrB_NAME(Fフリー) = ""
+            .mcntFPcolBColor(Fフリー) = gcolBフリー     'フリー
+            .mcntFPcolFColor(Fフリー) = gcolFフリー     'フリー
+            .mcntFPintF_FUNC(F新規) = False
+            .mcntFPstrL_NAME(F新規) = "F6"
+            .mcntFPstrB_NAME(F新規) = "新規"
+            .mcntFPcolBColor(F新規) = gcolB新規    '新規
+            .mcntFPcolFColor(F新規) = gcolF新規    '新規
+            .mcntFPintF_FUNC(F変更) = False
+            .mcntFPstrL_NAME(F変更) = "F7"
+            .mcntFPstrB_NAME(F変更) = "変更"
+            .mcntFPcolBColor(F変更) = gcolB変更    '変更
+            .mcntFPcolFColor(F変更) = gcolF変更    '変更
+            .mcntFPintF_FUNC(F削除) = False
+            .mcntFPstrL_NAME(F削除) = "F8"
+            .mcntFPstrB_NAME(F削除) = "削除"
+            .mcntFPcolBColor(F削除) = gcolB削除    '削除
+            .mcntFPcolFColor(F削除) = gcolF削除    '削除
+            .mcntFPintF_FUNC(F印刷) = False
+            .mcntFPstrL_NAME(F印刷) = "F9"
+            .mcntFPstrB_NAME(F印刷) = "印刷"
+            .mcntFPcolBColor(F印刷) = gcolB印字
+            .mcntFPcolFColor(F印刷) = gcolF印字
+            .mcntFPintF_FUNC(F検索) = False
+            .mcntFPstrL_NAME(F検索) = "F11"
+            .mcntFPstrB_NAME(F検索) = "検索"
+            .mcntFPcolBColor(F検索) = Color.LightGray            '検索
+            .mcntFPcolFColor(F検索) = Color.Black            '検索
+            .mcntFPintF_FUNC(F実行) = False
+            .mcntFPstrL_NAME(F実行) = "F12"
+            .mcntFPstrB_NAME(F実行) = "実行"
+            .mcntFPcolBColor(F実行) = Color.WhiteSmoke            '実行
+            .mcntFPcolFColor(F実行) = Color.DarkGreen            '実行
             '共通以外は外から設定
             '仕入用(最大１５行まで)
-            .mcntFPintF_FUNC(13) = True
+            .mcntFPintF_FUNC(F担当) = True
             ' Slots 13 to 24 are a second row of keys whose number is the slot minus 12. For
             ' example, slot 17 is F5 (設定).
-            .mcntFPstrL_NAME(13) = "F1 "
-            .mcntFPstrB_NAME(13) = "担当者"
-            .mcntFPcolBColor(13) = Color.LightGray            '担当者
-            .mcntFPcolFColor(13) = Color.Black            '担当者
-            .mcntFPintF_FUNC(15) = True
-            .mcntFPstrL_NAME(15) = "F3 "
-            .mcntFPstrB_NAME(15) = "印刷ｸﾘｱ"
-            .mcntFPcolBColor(15) = Color.LightPink
-            .mcntFPcolFColor(15) = Color.Red
-            .mcntFPintF_FUNC(17) = True
-            .mcntFPstrL_NAME(17) = "F5 "
-            .mcntFPstrB_NAME(17) = "設定"
-            .mcntFPcolBColor(17) = Color.LightGray            '設定
-            .mcntFPcolFColor(17) = Color.Black            '設定
+            .mcntFPstrL_NAME(F担当) = "F1 "
+            .mcntFPstrB_NAME(F担当) = "担当者"
+            .mcntFPcolBColor(F担当) = Color.LightGray            '担当者
+            .mcntFPcolFColor(F担当) = Color.Black            '担当者
+            .mcntFPintF_FUNC(F印刷ｸﾘｱ) = True
+            .mcntFPstrL_NAME(F印刷ｸﾘｱ) = "F3 "
+            .mcntFPstrB_NAME(F印刷ｸﾘｱ) = "印刷ｸﾘｱ"
+            .mcntFPcolBColor(F印刷ｸﾘｱ) = Color.LightPink
+            .mcntFPcolFColor(F印刷ｸﾘｱ) = Color.Red
+            .mcntFPintF_FUNC(F設定) = True
+            .mcntFPstrL_NAME(F設定) = "F5 "
+            .mcntFPstrB_NAME(F設定) = "設定"
+            .mcntFPcolBColor(F設定) = Color.LightGray            '設定
+            .mcntFPcolFColor(F設定) = Color.Black            '設定
 
             ' blnFkeyUse must have an upper bound of at least 24. Slot 0 is not copied.
-            For pintLoopCnt = 1 To 24
+            For pintLoopCnt = 1 To C_MAX_Fkey
                 blnFkeyUse(pintLoopCnt) = .mcntFPintF_FUNC(pintLoopCnt)
             Next
         End With
@@ -240,27 +240,27 @@ Partial Public Class frmH0322MH
         '配列データ分解
         strData = Split(mXml画面定義.Xml区分, ",")
         '項目属性データ設定
-        Call sub各項目定義変換処理(strData, 2)
+        Call sub各項目定義変換処理(strData, KeyCtrl.区分)
         strData = Split(mXml画面定義.Xml委託仕入, ",")
-        Call sub各項目定義変換処理(strData, 3)
+        Call sub各項目定義変換処理(strData, KeyCtrl.委託仕入)
         strData = Split(mXml画面定義.Xml伝票印刷, ",")
-        Call sub各項目定義変換処理(strData, 4)
+        Call sub各項目定義変換処理(strData, KeyCtrl.伝票印刷)
         strData = Split(mXml画面定義.Xml店舗, ",")
-        Call sub各項目定義変換処理(strData, 5)
+        Call sub各項目定義変換処理(strData, KeyCtrl.店舗)
         strData = Split(mXml画面定義.Xml仕入先, ",")
-        Call sub各項目定義変換処理(strData, 6)
+        Call sub各項目定義変換処理(strData, KeyCtrl.仕入先)
         strData = Split(mXml画面定義.Xml備考, ",")
-        Call sub各項目定義変換処理(strData, 7)
+        Call sub各項目定義変換処理(strData, KeyCtrl.備考)
         strData = Split(mXml画面定義.Xml担当者, ",")
-        Call sub各項目定義変換処理(strData, 8)
+        Call sub各項目定義変換処理(strData, KeyCtrl.担当者)
         strData = Split(mXml画面定義.Xml処理日付, ",")
-        Call sub各項目定義変換処理(strData, 9)
+        Call sub各項目定義変換処理(strData, KeyCtrl.処理日付)
         strData = Split(mXml画面定義.Xml伝票日付, ",")
-        Call sub各項目定義変換処理(strData, 10)
+        Call sub各項目定義変換処理(strData, KeyCtrl.伝票日付)
         strData = Split(mXml画面定義.Xml伝票番号, ",")
-        Call sub各項目定義変換処理(strData, 11)
+        Call sub各項目定義変換処理(strData, KeyCtrl.伝票番号)
         strData = Split(mXml画面定義.Xml発注伝番, ",")
-        Call sub各項目定義変換処理(strData, 12)
+        Call sub各項目定義変換処理(strData, KeyCtrl.発注伝番)
 
     End Sub
 
@@ -291,51 +291,51 @@ Partial Public Class frmH0322MH
 
         With Me
             '2   : 区分
-            subSet画面項目属性(2,
+            subSet画面項目属性(KeyCtrl.区分,
                           .lbl区分,
                           .cboKUBUN)
             '3   : 委託仕入
-            subSet画面項目属性(3,
+            subSet画面項目属性(KeyCtrl.委託仕入,
                           Nothing,
                           .chkItaku)
             '4   : 伝票印刷
-            subSet画面項目属性(4,
+            subSet画面項目属性(KeyCtrl.伝票印刷,
                           Nothing,
                           .chkPrint)
 
             '5   : 店舗コード
-            subSet画面項目属性(5,
+            subSet画面項目属性(KeyCtrl.店舗,
                           .lblTenpoCD,
                           .txtTenpo,
                           .lblTenpoNM)
             '6   : 仕入先コード
-            subSet画面項目属性(6,
+            subSet画面項目属性(KeyCtrl.仕入先,
                           .lblSiireCD,
                           .txtSiire,
                           .lblSiireNM)
             '7   : 備考
-            subSet画面項目属性(7,
+            subSet画面項目属性(KeyCtrl.備考,
                           .lblBiko,
                           .txtBiko)
             '8   : 担当者
-            subSet画面項目属性(8,
+            subSet画面項目属性(KeyCtrl.担当者,
                           .lblTantoCD,
                           .txtTanto,
                           .lblTantoNM)
             '9   : 処理日付
-            subSet画面項目属性(9,
+            subSet画面項目属性(KeyCtrl.処理日付,
                           .lblSDate,
                           .txtSDate)
             '10  : 伝票日付
-            subSet画面項目属性(10,
+            subSet画面項目属性(KeyCtrl.伝票日付,
                           .lblDDate,
                           .txtDDate)
             '11  : 伝票№
-            subSet画面項目属性(11,
+            subSet画面項目属性(KeyCtrl.伝票番号,
                           .lblDenp,
                           .txtDenp)
             '12  : H/M伝票№
-            subSet画面項目属性(12,
+            subSet画面項目属性(KeyCtrl.発注伝番,
                           .lblH_Denp,
                           .txtH_Denp)
         End With
@@ -380,7 +380,7 @@ Partial Public Class frmH0322MH
                 End If
                 ' lblSOUGAKU follows the supplier row (index 6). It is only ever shown here, never
                 ' hidden.
-                If intI = 6 Then
+                If intI = KeyCtrl.仕入先 Then
                     lblSOUGAKU.Visible = True              'コメント
                 End If
             End If
@@ -437,10 +437,10 @@ Partial Public Class frmH0322MH
     '発注伝番 KeyDown()
     '*****************************************************************
     Private Sub txtH_Denp_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtH_Denp.KeyDown
-        Dim pintProcMode As Integer ' 処理モード
+        Dim pintS_DATE As Integer ' 発注伝票の処理日付（0 = 指定なし）
         Dim pstr処理連番 As String = ""
 
-        pintProcMode = 0
+        pintS_DATE = 0
 
         Select Case e.KeyCode
             Case Keys.Enter
@@ -455,7 +455,7 @@ Partial Public Class frmH0322MH
                     End If
                 Else
                     '発注伝票あり
-                    If fncGet_1発注伝票(pintProcMode, fncCheck_CInt(txtTenpo.Text)) = True Then
+                    If fncGet_1発注伝票(pintS_DATE, fncCheck_CInt(txtTenpo.Text)) = True Then
                         Call subDisp_1発注伝票()
                     End If
                 End If
@@ -463,7 +463,6 @@ Partial Public Class frmH0322MH
     End Sub
 
     Private Sub txtDenp_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtDenp.KeyDown
-        Dim pstrERR_CODE As String = ""
 
         Select Case e.KeyCode
             Case Keys.Enter
@@ -484,8 +483,7 @@ Partial Public Class frmH0322MH
                 If genmMode = 処理Mode.新規 AndAlso 0 < fncGetDenpCount(True) Then
                     ' In new mode a slip that already exists is refused and the header stays
                     ' editable, so a different number can be entered.
-                    pstrERR_CODE = "既にこの伝票はあります。 処理を中止します。"
-                    Call MessageBox.Show(pstrERR_CODE, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    Call MessageBox.Show("既にこの伝票はあります。 処理を中止します。", "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Else
                     txtUnsou.Enabled = True
                     ' Same rule as in fncGetSiireInfo: tax is editable only when gintTAXKUBN is

@@ -8,32 +8,32 @@ Partial Public Class frmH0322MH
 #Region "********** マルチロウ後処理用 **********"
 
     Private Sub subTotal_Mrs(Optional ByVal blnDsp As Boolean = True)
-        Dim dec消費税 As Decimal
-        Dim dec合計額 As Decimal
-        Dim dec税込額 As Decimal
+        Dim decT_DKEI As Decimal
+        Dim decT_DKEIS As Decimal
+        Dim decT_DKEIN As Decimal
         Dim dec消費税額 As Decimal
-        Dim decT_Kei As Decimal
-        Dim decT_Keis As Decimal
-        Dim decT_Keid As Decimal
-        Dim decStand As Decimal
-        Dim intO_Date As Integer
-        Dim decT_K_Kosu As Decimal
-        Dim decT_K_Kei As Decimal
-        Dim decT_K_Keis As Decimal
+        Dim decT_SDKEI As Decimal
+        Dim decT_SDKEIS As Decimal
+        Dim decT_SDKEIN As Decimal
+        Dim decT_KOSU As Decimal
+        Dim intDDate As Integer
+        Dim decT_UKEI As Decimal
+        Dim decT_UKEIS As Decimal
+        Dim decT_UKEIN As Decimal
         Dim dec税込額D As Decimal
         Dim dec税込額SD As Decimal
         Dim dec消費税額SD As Decimal
 
-        dec消費税 = 0
-        decStand = 0
+        decT_DKEI = 0
+        decT_KOSU = 0
 
-        decT_Kei = 0
-        decT_Keis = 0
-        decT_Keid = 0
-        intO_Date = fncCheck_CInt(txtDDate.Text)
-        decT_K_Kosu = 0
-        decT_K_Kei = 0
-        decT_K_Keis = 0
+        decT_SDKEI = 0
+        decT_SDKEIS = 0
+        decT_SDKEIN = 0
+        intDDate = fncCheck_CInt(txtDDate.Text)
+        decT_UKEI = 0
+        decT_UKEIS = 0
+        decT_UKEIN = 0
 
         Dim intRowCnt As Integer
         subClearT(gudtGoukei)
@@ -43,16 +43,16 @@ Partial Public Class frmH0322MH
             With gudtMeisai(intRowCnt + 1)
                 If .intchkDelete = 0 Then
                     '合計系
-                    decStand = decStand + .decKOSU
-                    dec消費税 = dec消費税 + .decDKEI
-                    dec合計額 = dec合計額 + .decDKEIS
-                    dec税込額 = dec税込額 + .decDKEIN
-                    decT_K_Kosu = decT_K_Kosu + .decUKEI
-                    decT_K_Kei = decT_K_Kei + .decUKEIS
-                    decT_K_Keis = decT_K_Keis + .decUKEIN
-                    decT_Kei = decT_Kei + .decSDKEI
-                    decT_Keis = decT_Keis + .decSDKEIS
-                    decT_Keid = decT_Keid + .decSDKEIN
+                    decT_KOSU = decT_KOSU + .decKOSU
+                    decT_DKEI = decT_DKEI + .decDKEI
+                    decT_DKEIS = decT_DKEIS + .decDKEIS
+                    decT_DKEIN = decT_DKEIN + .decDKEIN
+                    decT_UKEI = decT_UKEI + .decUKEI
+                    decT_UKEIS = decT_UKEIS + .decUKEIS
+                    decT_UKEIN = decT_UKEIN + .decUKEIN
+                    decT_SDKEI = decT_SDKEI + .decSDKEI
+                    decT_SDKEIS = decT_SDKEIS + .decSDKEIS
+                    decT_SDKEIN = decT_SDKEIN + .decSDKEIN
 
                     '元帳単位金額算出 2013.02.26
                     Select Case .intTAXKUBN
@@ -72,11 +72,11 @@ Partial Public Class frmH0322MH
         Next intRowCnt
 
         '消費税計算
-        dec税込額D = fncGet税込額(gudtGoukei.decSZEI_TAISYO_D, gintTAXCOMP, 0, intO_Date)
+        dec税込額D = fncGet税込額(gudtGoukei.decSZEI_TAISYO_D, gintTAXCOMP, 0, intDDate)
         ' Tax is the tax-included amount minus the taxable base, worked out for the date in
         ' txtDDate.
         dec消費税額 = dec税込額D - gudtGoukei.decSZEI_TAISYO_D
-        dec税込額SD = fncGet税込額(gudtGoukei.decSZEI_TAISYO_SD, gintTAXCOMP, 0, intO_Date)
+        dec税込額SD = fncGet税込額(gudtGoukei.decSZEI_TAISYO_SD, gintTAXCOMP, 0, intDDate)
         dec消費税額SD = dec税込額SD - gudtGoukei.decSZEI_TAISYO_SD
 
         ' Unless gintTAXKUBN is 1, no separate consumption tax is kept.
@@ -88,12 +88,12 @@ Partial Public Class frmH0322MH
         If blnDsp = True Then
             With Me
                 If gbln数量小数桁 Then
-                    .lblTkosu.Text = Format(decStand, "##,###,###,##0.00")
+                    .lblTkosu.Text = Format(decT_KOSU, "##,###,###,##0.00")
                 Else
-                    .lblTkosu.Text = Format(decStand, "##,###,###,##0")
+                    .lblTkosu.Text = Format(decT_KOSU, "##,###,###,##0")
                 End If
-                .lblTDkei.Text = Format(decT_Keid, "##,###,###,##0")
-                .lblTUkei.Text = Format(decT_K_Keis, "##,###,###,##0")
+                .lblTDkei.Text = Format(decT_SDKEIN, "##,###,###,##0")
+                .lblTUkei.Text = Format(decT_UKEIN, "##,###,###,##0")
 
                 ' txtTAX is rewritten only when the tax differs from the last call, so a
                 ' hand-entered tax stays until the total tax changes. mdecOldTax is updated even
@@ -107,18 +107,18 @@ Partial Public Class frmH0322MH
 
         '金額構造体作成
         gudtGoukei.lngTANTO = fncCheck_CLng(txtTanto.Text)
-        gudtGoukei.decTKOSU = decStand
-        gudtGoukei.decTDKEI = dec消費税
-        gudtGoukei.decTDKEIS = dec合計額
-        gudtGoukei.decTDKEIN = dec税込額
+        gudtGoukei.decTKOSU = decT_KOSU
+        gudtGoukei.decTDKEI = decT_DKEI
+        gudtGoukei.decTDKEIS = decT_DKEIS
+        gudtGoukei.decTDKEIN = decT_DKEIN
 
-        gudtGoukei.decTUKEI = decT_K_Kosu
-        gudtGoukei.decTUKEIS = decT_K_Kei
-        gudtGoukei.decTUKEIN = decT_K_Keis
+        gudtGoukei.decTUKEI = decT_UKEI
+        gudtGoukei.decTUKEIS = decT_UKEIS
+        gudtGoukei.decTUKEIN = decT_UKEIN
 
-        gudtGoukei.decTSDKEI = decT_Kei
-        gudtGoukei.decTSDKEIS = decT_Keis
-        gudtGoukei.decTSDKEIN = decT_Keid
+        gudtGoukei.decTSDKEI = decT_SDKEI
+        gudtGoukei.decTSDKEIS = decT_SDKEIS
+        gudtGoukei.decTSDKEIN = decT_SDKEIN
 
         gudtGoukei.decNEBIKI = 0
         gudtGoukei.decSORYO = fncCheck_CLng(txtUnsou.Text)
@@ -211,10 +211,7 @@ Partial Public Class frmH0322MH
         Dim intSyu As Integer
         Dim intTenpo As Integer
         Dim intGyo As Integer
-        Dim strChk As String
         Dim strKey As String
-
-        Dim strMsg As String
 
         intRtn = 0
         intSyu = 0
@@ -291,12 +288,10 @@ Partial Public Class frmH0322MH
                         ' receives the rows, but earlier rows in gudtMeisai have already been
                         ' changed.
                         If .lngJAN = 0 Then
-                            strChk = "商品コードの自動取得に失敗しました。"
-                            MessageBox.Show(strChk, "確認", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                            MessageBox.Show("商品コードの自動取得に失敗しました。", "確認", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                             Return -1
                         ElseIf .lngJAN = -2 Then
-                            strMsg = "ラベル連番の再設定に失敗しました。"
-                            MessageBox.Show(strMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                            MessageBox.Show("ラベル連番の再設定に失敗しました。", "確認", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                             Return -1
                         End If
                     Else
@@ -479,7 +474,6 @@ Partial Public Class frmH0322MH
     Private Sub subCheckUpdateMeisaiErr()
         Dim intCnt As Integer
         Dim intTenpo As Integer
-        Dim intRow As Integer
         Dim blnFind As Boolean
 
 
@@ -516,8 +510,7 @@ Partial Public Class frmH0322MH
                             ' The error mark is cleared and the row turns green only when both
                             ' checks pass; failing rows keep the mark.
                             .intERR = 0
-                            intRow = intCnt - 1
-                            mrsMeisai.Rows(intRow).BackColor = Color.GreenYellow
+                            mrsMeisai.Rows(intCnt - 1).BackColor = Color.GreenYellow
                         End If
                     End If
                 Else
@@ -528,14 +521,12 @@ Partial Public Class frmH0322MH
     End Sub
 
     Private Function fncCheckSameHINBAN(ByVal strHINBAN As String, ByVal intIn_MRow As Integer) As Integer
-        Dim intIndex As Integer
         Dim i As Integer
 
         '同一品番の存在行を返す　存在しないときは-1を返す
 
         For i = 0 To mrsMeisai.RowCount - 2
-            intIndex = i + 1
-            With gudtMeisai(intIndex)
+            With gudtMeisai(i + 1)
                 ' The row passed in is excluded from the search. The result is a 0-based grid row,
                 ' and an empty item number matches other empty ones.
                 If .intchkDelete = 0 AndAlso intIn_MRow <> i Then
@@ -550,14 +541,12 @@ Partial Public Class frmH0322MH
     End Function
 
     Private Function fncCheckSameHINBAN2(ByVal strHINBAN As String, ByVal intCneckGyo As Integer) As Integer
-        Dim intIndex As Integer
         Dim i As Integer
 
         '同一品番の存在行を返す　存在しないときは-1を返す
 
         For i = 1 To intCneckGyo - 1
-            intIndex = i
-            With gudtMeisai(intIndex)
+            With gudtMeisai(i)
                 If strHINBAN = .strHINBAN AndAlso .intchkDelete = 0 Then
                     Return i '同一品番有、行目を返す
                 End If
