@@ -45,6 +45,6 @@ Partial Class frmH0322MH
     Friend WithEvents lblPrnTitle As System.Windows.Forms.Label
     Friend WithEvents txtH_Denp As NnsTextBox.NnsTextBox
     Friend WithEvents lblH_Denp As System.Windows.Forms.Label
-    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents lblH_DenpTitle As System.Windows.Forms.Label
     Friend WithEvents lblPanel As System.Windows.Forms.Label
 End Class

@@ -14,7 +14,7 @@ Partial Class frmH0322MH
         Me.txtKaiseiDummy = New System.Windows.Forms.TextBox()
         Me.txtH_Denp = New NnsTextBox.NnsTextBox()
         Me.lblH_Denp = New System.Windows.Forms.Label()
-        Me.Label1 = New System.Windows.Forms.Label()
+        Me.lblH_DenpTitle = New System.Windows.Forms.Label()
         Me.lblPanel = New System.Windows.Forms.Label()
         Me.cboTanto = New System.Windows.Forms.ComboBox()
         Me.cboSiire = New System.Windows.Forms.ComboBox()
@@ -102,7 +102,7 @@ Partial Class frmH0322MH
         Me.pnlKey.Controls.Add(Me.txtKaiseiDummy)
         Me.pnlKey.Controls.Add(Me.txtH_Denp)
         Me.pnlKey.Controls.Add(Me.lblH_Denp)
-        Me.pnlKey.Controls.Add(Me.Label1)
+        Me.pnlKey.Controls.Add(Me.lblH_DenpTitle)
         Me.pnlKey.Controls.Add(Me.lblPanel)
         Me.pnlKey.Controls.Add(Me.cboTanto)
         Me.pnlKey.Controls.Add(Me.cboSiire)
@@ -210,17 +210,17 @@ Partial Class frmH0322MH
         Me.lblH_Denp.TabIndex = 15
         Me.lblH_Denp.Text = "発注伝票番号:"
         '
-        'Label1
+        'lblH_DenpTitle
         '
-        Me.Label1.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer))
-        Me.Label1.Font = New System.Drawing.Font("MS UI Gothic", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.Label1.ForeColor = System.Drawing.Color.White
-        Me.Label1.Location = New System.Drawing.Point(5, 33)
-        Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(162, 20)
-        Me.Label1.TabIndex = 14
-        Me.Label1.Text = " 発注伝票 読出し"
-        Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.lblH_DenpTitle.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer))
+        Me.lblH_DenpTitle.Font = New System.Drawing.Font("MS UI Gothic", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.lblH_DenpTitle.ForeColor = System.Drawing.Color.White
+        Me.lblH_DenpTitle.Location = New System.Drawing.Point(5, 33)
+        Me.lblH_DenpTitle.Name = "lblH_DenpTitle"
+        Me.lblH_DenpTitle.Size = New System.Drawing.Size(162, 20)
+        Me.lblH_DenpTitle.TabIndex = 14
+        Me.lblH_DenpTitle.Text = " 発注伝票 読出し"
+        Me.lblH_DenpTitle.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'lblPanel
         '

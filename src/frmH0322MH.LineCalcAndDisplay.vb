@@ -85,7 +85,7 @@ Partial Public Class frmH0322MH
     Private Sub subCell_UKIN(ByVal intMRow As Integer, ByVal decUKINN As Decimal)
         Dim strWork As String
         Dim intNOUHIN As Integer
-        Dim lngKINGAKU1 As Decimal                     '計算後の金額
+        Dim decKINGAKU1 As Decimal                     '計算後の金額
 
         intNOUHIN = fncCheck_CInt(Me.txtSDate.Text)
         With gudtMeisai(intMRow + 1)
@@ -94,9 +94,9 @@ Partial Public Class frmH0322MH
 
             Select Case .intTAXKUBN
                 Case 0, 1
-                    lngKINGAKU1 = fncGet税込額(.decUKIN, gint端数処理, .intBUMON, intNOUHIN)
+                    decKINGAKU1 = fncGet税込額(.decUKIN, gint端数処理, .intBUMON, intNOUHIN)
                 Case 2
-                    lngKINGAKU1 = decUKINN
+                    decKINGAKU1 = decUKINN
                 Case Else
                     strWork = "税区分データが不正です。  TAXKUBN = " & .intTAXKUBN.ToString
                     MessageBox.Show(strWork, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -105,13 +105,13 @@ Partial Public Class frmH0322MH
 
             ' An empty (zero) tax-included price is filled from the calculation, not compared.
             If .decUKINS = 0 Then
-                .decUKINS = lngKINGAKU1
+                .decUKINS = decKINGAKU1
             Else
                 ' Only warns and keeps the entered tax-included price. No check is made when
                 ' gintCheck差額 is 0 or less. Example: threshold 10, entered 1100, calculated 1080
                 ' gives a difference of 20 and a warning.
-                If gintCheck差額 > 0 AndAlso Math.Abs(.decUKINS - lngKINGAKU1) >= gintCheck差額 Then
-                    strWork = "計算上の税込金額は  " & lngKINGAKU1.ToString("#,##0") & "  です。" & vbCrLf & _
+                If gintCheck差額 > 0 AndAlso Math.Abs(.decUKINS - decKINGAKU1) >= gintCheck差額 Then
+                    strWork = "計算上の税込金額は  " & decKINGAKU1.ToString("#,##0") & "  です。" & vbCrLf & _
                               "　　　　ご確認ください。"
                     MessageBox.Show(strWork, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End If
@@ -122,7 +122,7 @@ Partial Public Class frmH0322MH
     Private Sub subCell_UKINS(ByVal intMRow As Integer, ByVal decUKINN As Decimal)
         Dim strWork As String
         Dim intNOUHIN As Integer
-        Dim lngKINGAKU1 As Decimal                     '計算後の金額
+        Dim decKINGAKU1 As Decimal                     '計算後の金額
 
         intNOUHIN = fncCheck_CInt(Me.txtSDate.Text)
         With gudtMeisai(intMRow + 1)
@@ -131,9 +131,9 @@ Partial Public Class frmH0322MH
 
             Select Case .intTAXKUBN
                 Case 0, 1
-                    lngKINGAKU1 = fncGet税抜額(.decUKINS, gint端数処理, .intBUMON, intNOUHIN)
+                    decKINGAKU1 = fncGet税抜額(.decUKINS, gint端数処理, .intBUMON, intNOUHIN)
                 Case 2
-                    lngKINGAKU1 = decUKINN
+                    decKINGAKU1 = decUKINN
                 Case Else
                     strWork = "税区分データが不正です。  TAXKUBN = " & .intTAXKUBN.ToString
                     MessageBox.Show(strWork, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -143,10 +143,10 @@ Partial Public Class frmH0322MH
             ' Mirror of subCell_UKIN: an empty tax-excluded price is filled, otherwise the entry
             ' is kept and at most a warning is shown.
             If .decUKIN = 0 Then
-                .decUKIN = lngKINGAKU1
+                .decUKIN = decKINGAKU1
             Else
-                If gintCheck差額 > 0 AndAlso Math.Abs(.decUKIN - lngKINGAKU1) >= gintCheck差額 Then
-                    strWork = "計算上の税抜金額は  " & lngKINGAKU1.ToString("#,##0") & "  です。" & vbCrLf & _
+                If gintCheck差額 > 0 AndAlso Math.Abs(.decUKIN - decKINGAKU1) >= gintCheck差額 Then
+                    strWork = "計算上の税抜金額は  " & decKINGAKU1.ToString("#,##0") & "  です。" & vbCrLf & _
                               "　　　　ご確認ください。"
                     MessageBox.Show(strWork, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End If
@@ -279,7 +279,7 @@ Partial Public Class frmH0322MH
                 ' Rate as a percent of the shown selling price. Example: cost 600, price 1000
                 ' gives 60. It is skipped when the price is 0 to avoid dividing by zero, and the
                 ' cell then keeps its earlier value.
-                Me.mrsMeisai(intMRow, "KAKERITU").Value = CDec(.decSDKINN * 100 / .decUKINN)
+                Me.mrsMeisai(intMRow, "KAKERITU").Value = .decSDKINN * 100 / .decUKINN
             End If
             SetForeColor(intMRow)
 
@@ -356,7 +356,7 @@ Partial Public Class frmH0322MH
     Private Sub subDisp_MrsGrid(ByVal intReadMax As Integer, ByVal bln発注伝票 As Boolean)
         Dim i As Integer
         Dim j As Integer
-        Dim strMakerName As String = ""
+        Dim strName As String = ""
 
         mintMaxGyo = 0
 
@@ -406,8 +406,8 @@ Partial Public Class frmH0322MH
                 If gblnColorNameType Then
                     Me.mrsMeisai(j, "COLOR").Value = .strCOLONAME
                 Else
-                    strMakerName = fncGetNM_MyTable(gdtbColor, .intCOLONO)
-                    Me.mrsMeisai(j, "COLOR").Value = .intCOLONO.ToString.PadLeft(4) & " : " & strMakerName
+                    strName = fncGetNM_MyTable(gdtbColor, .intCOLONO)
+                    Me.mrsMeisai(j, "COLOR").Value = .intCOLONO.ToString.PadLeft(4) & " : " & strName
                 End If
 
                 ' A single space is treated as no size name.
@@ -417,8 +417,8 @@ Partial Public Class frmH0322MH
                 If gblnSizeNameType Then
                     Me.mrsMeisai(j, "SIZE").Value = .strSIZENAME
                 Else
-                    strMakerName = fncGetNM_MyTable(gdtbSIZE, .intSIZENO)
-                    Me.mrsMeisai(j, "SIZE").Value = .intSIZENO.ToString.PadLeft(4) & " : " & strMakerName
+                    strName = fncGetNM_MyTable(gdtbSIZE, .intSIZENO)
+                    Me.mrsMeisai(j, "SIZE").Value = .intSIZENO.ToString.PadLeft(4) & " : " & strName
                 End If
 
 
@@ -439,17 +439,17 @@ Partial Public Class frmH0322MH
 
                 '20110830
                 If .decUKINN <> 0 Then
-                    Me.mrsMeisai(j, "KAKERITU").Value = CDec(.decSDKINN * 100 / .decUKINN)
+                    Me.mrsMeisai(j, "KAKERITU").Value = .decSDKINN * 100 / .decUKINN
                 End If
 
-                strMakerName = ""
+                strName = ""
                 If .intCM1 > 0 Then
-                    strMakerName = "CM1:" & fncGetNM_MyTable(gdtbCM, .intCM1)
+                    strName = "CM1:" & fncGetNM_MyTable(gdtbCM, .intCM1)
                 End If
                 If .intCM2 > 0 Then
-                    strMakerName = strMakerName & vbCrLf & "CM2:" & fncGetNM_MyTable(gdtbCM, .intCM2)
+                    strName = strName & vbCrLf & "CM2:" & fncGetNM_MyTable(gdtbCM, .intCM2)
                 End If
-                Me.mrsMeisai(j, "CM").ToolTipText = strMakerName
+                Me.mrsMeisai(j, "CM").ToolTipText = strName
 
                 ' The value 99999999 in intERR marks a row to highlight.
                 If .intERR = 99999999 Then ChageRowColor(j, Color.Orange)

@@ -172,8 +172,7 @@ Partial Public Class frmH0322MH
             intKubun += 8
         End If
 
-        Dim objSITZ As clsSITZ.ClsSITZ = gobjSITZ
-        With objSITZ
+        With gobjSITZ
 
             .mintKaisya = gintIni会社
             .mudtKey.intKAISYA = gintIni会社
@@ -231,8 +230,7 @@ Partial Public Class frmH0322MH
         intTenpo = fncCheck_CInt(txtTenpo.Text)
         intSiire = fncCheck_CInt(txtSiire.Text)
 
-        Dim objHACY As clsHACY.ClsHACY = gobjHACY
-        With objHACY
+        With gobjHACY
 
             .mintKaisya = gintIni会社
             .mudtKey.intKAISYA = gintIni会社
@@ -313,7 +311,7 @@ Partial Public Class frmH0322MH
 
             ' 店舗情報
             .txtTenpo.Text = gobjHACY.mudtKey.intTENPO.ToString
-            .lblTenpoNM.Text = fncGetNM_MyTable(gdtbTENPO, CObj(fncCheck_CInt(Me.txtTenpo.Text)))
+            .lblTenpoNM.Text = fncGetNM_MyTable(gdtbTENPO, fncCheck_CInt(Me.txtTenpo.Text))
 
             ' Staff, memo and consignment in the header all come from the first detail line.
             .lblTantoNM.Text = fncGetNM_MyTable(gdtbTANTO, gudtMeisai(1).lngTANTO)
@@ -380,8 +378,7 @@ Partial Public Class frmH0322MH
 
         '//　発注伝票の取得
 
-        Dim objHACY As clsHACY.ClsHACY = gobjHACY
-        With objHACY
+        With gobjHACY
 
             .mintKaisya = gintIni会社
             .mudtKey.intKAISYA = gintIni会社
@@ -418,7 +415,7 @@ Partial Public Class frmH0322MH
     Private Sub subToMeisaiFromObjHacy(ByVal objHACY As clsHACY.ClsHACY, _
                                     ByVal intReadMax As Integer)
 
-        Dim intFlagCount As Integer
+        Dim intGyo As Integer
         Dim intCount As New Integer
 
 
@@ -426,20 +423,20 @@ Partial Public Class frmH0322MH
         '行
         ReDim Preserve gudtMeisai(intReadMax + 5)
         ReDim Preserve gudtIniValue(intReadMax + 5)
-        For intFlagCount = 1 To intReadMax
+        For intGyo = 1 To intReadMax
 
-            With gudtMeisai(intFlagCount)
+            With gudtMeisai(intGyo)
                 .intGYO = 0
                 .intBGYO = 0
 
-                .lngTANTO = objHACY.mudtM(intFlagCount).lngTANTO
-                .intMAKER = objHACY.mudtM(intFlagCount).intMAKER
-                .intBUMON = objHACY.mudtM(intFlagCount).intBUMON
-                .lngJAN = objHACY.mudtM(intFlagCount).lngJAN
-                .intTOKUBAI = objHACY.mudtM(intFlagCount).intTOKUBAI
-                .intHAHOU = objHACY.mudtM(intFlagCount).intHAHOU
-                .intITAK = objHACY.mudtM(intFlagCount).intITAK
-                .intTAXKUBN = objHACY.mudtM(intFlagCount).intTAXKUBN
+                .lngTANTO = objHACY.mudtM(intGyo).lngTANTO
+                .intMAKER = objHACY.mudtM(intGyo).intMAKER
+                .intBUMON = objHACY.mudtM(intGyo).intBUMON
+                .lngJAN = objHACY.mudtM(intGyo).lngJAN
+                .intTOKUBAI = objHACY.mudtM(intGyo).intTOKUBAI
+                .intHAHOU = objHACY.mudtM(intGyo).intHAHOU
+                .intITAK = objHACY.mudtM(intGyo).intITAK
+                .intTAXKUBN = objHACY.mudtM(intGyo).intTAXKUBN
 
                 ' 還元率、還元額取得
                 gobjSYOHN.mudtSYOHN = New clsSYOHN.mclsSYOHN.Data(0) {}
@@ -457,15 +454,15 @@ Partial Public Class frmH0322MH
                 ' Quantity still to receive is the ordered count minus the count already received.
                 ' At or below zero it becomes 0 and the line is flagged for deletion: ordered 10,
                 ' received 12 gives -2, so quantity 0 with intchkDelete 1.
-                .decKOSU = objHACY.mudtM(intFlagCount).decKOSU - objHACY.mudtM(intFlagCount).decSIKOSU
+                .decKOSU = objHACY.mudtM(intGyo).decKOSU - objHACY.mudtM(intGyo).decSIKOSU
                 .intchkDelete = 0
                 If .decKOSU <= 0 Then
                     .decKOSU = 0
                     .intchkDelete = 1
                 End If
 
-                .decSDKIN = objHACY.mudtM(intFlagCount).decSDKIN
-                .decSDKINS = objHACY.mudtM(intFlagCount).decSDKINS
+                .decSDKIN = objHACY.mudtM(intGyo).decSDKIN
+                .decSDKINS = objHACY.mudtM(intGyo).decSDKINS
 
                 ' A zero base price sets the rebate and both cost fields to zero instead of
                 ' deriving them.
@@ -484,8 +481,8 @@ Partial Public Class frmH0322MH
                     .decDKIN = .decSDKIN + .decBUDUMI_PKIN + .decBUDUMI_KIN
                     .decDKINS = fncGet税込額(.decDKIN, gint端数処理, .intBUMON, fncCheck_CInt(Me.txtDDate.Text))
                 End If
-                .decUKIN = objHACY.mudtM(intFlagCount).decUKIN
-                .decUKINS = objHACY.mudtM(intFlagCount).decUKINS
+                .decUKIN = objHACY.mudtM(intGyo).decUKIN
+                .decUKINS = objHACY.mudtM(intGyo).decUKINS
 
                 ' Line totals are unit amount times remaining quantity, so a line with quantity 0
                 ' totals 0.
@@ -500,10 +497,10 @@ Partial Public Class frmH0322MH
 
                 .intZKOSIN = 0
 
-                .strHINBAN = objHACY.mudtM(intFlagCount).strHINBAN
-                .intCOLONO = objHACY.mudtM(intFlagCount).intCOLONO
-                .intSIZENO = objHACY.mudtM(intFlagCount).intSIZENO
-                .intKISETU = objHACY.mudtM(intFlagCount).intKISETU
+                .strHINBAN = objHACY.mudtM(intGyo).strHINBAN
+                .intCOLONO = objHACY.mudtM(intGyo).intCOLONO
+                .intSIZENO = objHACY.mudtM(intGyo).intSIZENO
+                .intKISETU = objHACY.mudtM(intGyo).intKISETU
 
                 .decSKKEI = .decSDKEI
                 .decSKKEIS = .decSDKEIS
@@ -528,37 +525,37 @@ Partial Public Class frmH0322MH
                 .decPKEIN = 0
 
 
-                .intNDATE = objHACY.mudtM(intFlagCount).intNDATE
+                .intNDATE = objHACY.mudtM(intGyo).intNDATE
 
                 .intHSDate = objHACY.mudtKey.intS_DATE
                 .intHDenp = objHACY.mudtKey.intDENP
-                .intHGyo = objHACY.mudtM(intFlagCount).intGYO
-                .intMGyo = objHACY.mudtM(intFlagCount).intMGYO
-                .strCOLONAME = objHACY.mudtM(intFlagCount).strCOLONAME
-                .strSIZENAME = objHACY.mudtM(intFlagCount).strSIZENAME
-                .intSIZEPAT = objHACY.mudtM(intFlagCount).intSIZEPAT
+                .intHGyo = objHACY.mudtM(intGyo).intGYO
+                .intMGyo = objHACY.mudtM(intGyo).intMGYO
+                .strCOLONAME = objHACY.mudtM(intGyo).strCOLONAME
+                .strSIZENAME = objHACY.mudtM(intGyo).strSIZENAME
+                .intSIZEPAT = objHACY.mudtM(intGyo).intSIZEPAT
                 .intHTenpo = objHACY.mudtKey.intTENPO
                 .intHSiire = objHACY.mudtKey.intSIIRE
 
-                .intHSIDate = objHACY.mudtM(intFlagCount).intSIDATE
-                .intHSIKosu = objHACY.mudtM(intFlagCount).decSIKOSU
-                .intHSIDenp = objHACY.mudtM(intFlagCount).intSIDENP
-                .intHSIENDDate = objHACY.mudtM(intFlagCount).intSIENDDATE
-                .intSIENDDATE = objHACY.mudtM(intFlagCount).intSIENDDATE
+                .intHSIDate = objHACY.mudtM(intGyo).intSIDATE
+                .intHSIKosu = objHACY.mudtM(intGyo).decSIKOSU
+                .intHSIDenp = objHACY.mudtM(intGyo).intSIDENP
+                .intHSIENDDate = objHACY.mudtM(intGyo).intSIENDDATE
+                .intSIENDDATE = objHACY.mudtM(intGyo).intSIENDDATE
 
-                .intNDATE1 = objHACY.mudtM(intFlagCount).intNDATE1
-                .intGENKA = objHACY.mudtM(intFlagCount).intGENKA
-                .intPRES = objHACY.mudtM(intFlagCount).intPRES
-                .intLABELNO = objHACY.mudtM(intFlagCount).intLABELNO
-                .strMEMO1_TAG = "" + objHACY.mudtM(intFlagCount).strMEMO1
-                .strMEMO2_TAG = "" + objHACY.mudtM(intFlagCount).strMEMO2
+                .intNDATE1 = objHACY.mudtM(intGyo).intNDATE1
+                .intGENKA = objHACY.mudtM(intGyo).intGENKA
+                .intPRES = objHACY.mudtM(intGyo).intPRES
+                .intLABELNO = objHACY.mudtM(intGyo).intLABELNO
+                .strMEMO1_TAG = "" + objHACY.mudtM(intGyo).strMEMO1
+                .strMEMO2_TAG = "" + objHACY.mudtM(intGyo).strMEMO2
 
                 '修正のため仕入済数の減算行われている
                 ' 都度仕入の数も算出用の初期値
-                gudtIniValue(intFlagCount).decNowSIIRE = objHACY.mudtM(intFlagCount).decSIKOSU
+                gudtIniValue(intGyo).decNowSIIRE = objHACY.mudtM(intGyo).decSIKOSU
                 ' Together with the line above, this keeps the slip's original ordered and
                 ' received counts as the starting values for later recalculation.
-                gudtIniValue(intFlagCount).decH_KOSU = objHACY.mudtM(intFlagCount).decKOSU
+                gudtIniValue(intGyo).decH_KOSU = objHACY.mudtM(intGyo).decKOSU
 
             End With
 

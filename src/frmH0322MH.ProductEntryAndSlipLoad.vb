@@ -122,10 +122,7 @@ Partial Public Class frmH0322MH
     ''' Fills gudtMeisai(intMRow + 1) from the product record, with the staff taken from the header.
     ''' </summary>
     Private Sub subSet_MeisaiArray(ByVal intMRow As Integer, ByVal udtSYOHN As clsSYOHN.mclsSYOHN.Data)
-        Dim intSMRow As Integer
-
-        intSMRow = intMRow + 1
-        With gudtMeisai(intSMRow)
+        With gudtMeisai(intMRow + 1)
             .intLine = intMRow + 1    '' 行
             .intMKUBN = udtSYOHN.mintSETKUB        '' 商品マスタの商区分設定
             .intBGYO = 0             '' 分岐行の有無
@@ -151,9 +148,9 @@ Partial Public Class frmH0322MH
             .intSIZENO = udtSYOHN.mintSIZENO           '' サイズ
             .intKISETU = udtSYOHN.mintKISETU           '' 季節 ''110815
             '' 個別最終計
-            .decKKEI = CDec(.decDKEI)
-            .decKKEIS = CDec(.decDKEIS)
-            .decKKEIN = CDec(.decDKEIN)
+            .decKKEI = .decDKEI
+            .decKKEIS = .decDKEIS
+            .decKKEIN = .decDKEIN
             .decPKEIN = 0               '' 未消化金額
             .intKIKAKCD1 = udtSYOHN.mintKIKAKCD1      '' 規格コード１
             .intKIKAKCD2 = udtSYOHN.mintKIKAKCD2
@@ -194,7 +191,6 @@ Partial Public Class frmH0322MH
     ''商品検索SQL文発行
     Private Function MakeSQLJanList(ByVal strHinban As String, ByVal intMaker As Integer) As String
         Dim strSQL As String
-        strSQL = ""
 
         strSQL = " select "
         strSQL += "   NVL(A.CD      ,0  ) as JAN   "
@@ -230,7 +226,7 @@ Partial Public Class frmH0322MH
         ' Returns 1 when a product with this part number, maker and supplier exists and was copied
         ' into the row, 0 when none, -1 on a database error after logging the SQL.
         Dim cmdDB As New OracleCommand
-        Dim drSITZ As OracleDataReader = Nothing
+        Dim drSYOHN As OracleDataReader = Nothing
         Dim strSQL As String = ""
         Dim intRet As Integer = 0
 
@@ -265,31 +261,31 @@ Partial Public Class frmH0322MH
                 .Connection = gobjCommDB.mcnnMate
             End With
 
-            drSITZ = cmdDB.ExecuteReader()
+            drSYOHN = cmdDB.ExecuteReader()
 
-            If drSITZ.Read() Then
+            If drSYOHN.Read() Then
                 intRet = 1
-                gudtMeisai(intMRow + 1).intBUMON = CInt(drSITZ("BUMON"))
-                gudtMeisai(intMRow + 1).intTAXKUBN = CInt(drSITZ("SIRTAX"))
-                gudtMeisai(intMRow + 1).strNAME = drSITZ("NM").ToString()
+                gudtMeisai(intMRow + 1).intBUMON = CInt(drSYOHN("BUMON"))
+                gudtMeisai(intMRow + 1).intTAXKUBN = CInt(drSYOHN("SIRTAX"))
+                gudtMeisai(intMRow + 1).strNAME = drSYOHN("NM").ToString()
                 '開成商事の時、原単価系は更新しない
                 If gbln開成商事 Then
                 Else
                     ' When the flag tested above is set, cost, sale and list prices stay as they
                     ' are and only department, tax class and name are copied.
-                    gudtMeisai(intMRow + 1).decDKIN = CDec(drSITZ("DKIN"))
-                    gudtMeisai(intMRow + 1).decDKINS = CDec(drSITZ("DKINS"))
-                    gudtMeisai(intMRow + 1).decUKIN = CDec(drSITZ("UKIN"))
-                    gudtMeisai(intMRow + 1).decUKINS = CDec(drSITZ("UKINS"))
-                    gudtMeisai(intMRow + 1).decTEIKA = CDec(drSITZ("TEIKA"))
+                    gudtMeisai(intMRow + 1).decDKIN = CDec(drSYOHN("DKIN"))
+                    gudtMeisai(intMRow + 1).decDKINS = CDec(drSYOHN("DKINS"))
+                    gudtMeisai(intMRow + 1).decUKIN = CDec(drSYOHN("UKIN"))
+                    gudtMeisai(intMRow + 1).decUKINS = CDec(drSYOHN("UKINS"))
+                    gudtMeisai(intMRow + 1).decTEIKA = CDec(drSYOHN("TEIKA"))
                 End If
             End If
         Catch ex As Exception
             gobjCommDB.psbログ出力ERR(gstrPGMID, strSQL, Nothing)
             intRet = -1
         Finally
-            If drSITZ IsNot Nothing AndAlso Not drSITZ.IsClosed Then
-                drSITZ.Close()
+            If drSYOHN IsNot Nothing AndAlso Not drSYOHN.IsClosed Then
+                drSYOHN.Close()
             End If
             cmdDB.Dispose()
         End Try
@@ -512,8 +508,8 @@ Partial Public Class frmH0322MH
 
             .txtBiko.Text = gobjSITZ.mudtT.strMEMO
 
-            .txtSDate.Text = CStr(Format(gobjSITZ.mudtKey.intS_DATE, "0000/00/00"))
-            .txtDDate.Text = CStr(Format(gobjSITZ.mudtKey.intDDATE, "0000/00/00"))
+            .txtSDate.Text = Format(gobjSITZ.mudtKey.intS_DATE, "0000/00/00")
+            .txtDDate.Text = Format(gobjSITZ.mudtKey.intDDATE, "0000/00/00")
 
             ' The staff member is taken from detail row 1, not from the slip header.
             .txtTanto.Text = gudtMeisai(1).lngTANTO.ToString
@@ -578,7 +574,7 @@ Partial Public Class frmH0322MH
 
                 .CntFP.mcntFPstrMsg = " F12実行で、この伝票を削除します。"
                 .CntFP.cntsubFP_Disp(5)
-                .CntFP.cntsubFP_Focus(12)
+                .CntFP.cntsubFP_Focus(F実行)
             End With
         End If
 
@@ -586,8 +582,7 @@ Partial Public Class frmH0322MH
 
 #Region " 検索起動処理　FrmDENP_GET "
 
-    Private Function fnc検索_FrmDENP_GET(ByVal genmMode As 処理Mode, ByRef intS_DATE As Integer) As Boolean
-        Dim strSQL As String
+    Private Function fnc検索_FrmDENP_GET(ByVal enmMode As 処理Mode, ByRef intS_DATE As Integer) As Boolean
         Dim strMsg As String
         Dim intKUBN As Integer
 
@@ -600,7 +595,7 @@ Partial Public Class frmH0322MH
             .mcnnMate = gobjCommDB.mcnnMate         'データベース接続
             .gintInMode = 1                         '単一検索
 
-            .gintInDenpNo = IIf(genmMode = 処理Mode.新規, 33, 37)    'MODIFY 2018/01/22 伝票NOを必ずセットする
+            .gintInDenpNo = IIf(enmMode = 処理Mode.新規, 33, 37)    'MODIFY 2018/01/22 伝票NOを必ずセットする
 
             .gintInIKaisya = gintIni会社                '会社
             .gintIn区分 = intKUBN                       '区分
@@ -618,13 +613,13 @@ Partial Public Class frmH0322MH
         'フォームのリターン値、判定
         If mobjDENP_Get.gblnOutFlag Then
             With mobjDENP_Get
-                If genmMode = 処理Mode.新規 Then
+                If enmMode = 処理Mode.新規 Then
                     '発注伝票チェック
                     If .gintOut区分 <> 1 Then
                         ' In new mode only order slips of division 1 are accepted.
-                        strSQL = "発注伝票からの処理は 仕入(区分01）のみです。" & vbCrLf &
+                        strMsg = "発注伝票からの処理は 仕入(区分01）のみです。" & vbCrLf &
                               "この発注伝票は処理対象外です。"
-                        MessageBox.Show(strSQL, "確認", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+                        MessageBox.Show(strMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                         Exit Function
                     End If
                     '元伝票情報セット
@@ -647,8 +642,8 @@ Partial Public Class frmH0322MH
                     txtTenpo.Text = .gintOut店舗.ToString
                     txtSiire.Text = .gintOut仕入先.ToString
                     txtDenp.Text = .gintOut伝票番号.ToString
-                    txtSDate.Text = CStr(Format(.gintOut処理日付, "0000/00/00"))
-                    txtDDate.Text = CStr(Format(.gintOut伝票日付, "0000/00/00"))
+                    txtSDate.Text = Format(.gintOut処理日付, "0000/00/00")
+                    txtDDate.Text = Format(.gintOut伝票日付, "0000/00/00")
 
                     ' The full key, including SEQ, is set so the later read fetches exactly the
                     ' chosen slip.
