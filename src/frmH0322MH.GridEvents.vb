@@ -176,7 +176,7 @@ Partial Public Class frmH0322MH
             Return intRet
         End If
         'ポイント部
-        Dim Row As Integer = Me.mrsMeisai.CurrentRow.Index
+        Dim intRow As Integer = Me.mrsMeisai.CurrentRow.Index
 
         Select Case Me.mrsMeisai.CurrentCell.Name
             Case "JAN"
@@ -245,8 +245,8 @@ Partial Public Class frmH0322MH
                     objJanList.Dispose()
                 End If
                 If 0 < lngJAN Then
-                    Me.mrsMeisai(Row, "JAN").Value = lngJAN
-                    strProcess = fncCell_JAN(Row, lngJAN)
+                    Me.mrsMeisai(intRow, "JAN").Value = lngJAN
+                    strProcess = fncCell_JAN(intRow, lngJAN)
                     '20191106 インボイス対応 -------------------------------------------------------------------------start
                     If strProcess = gstrMsg仕入先不一致 Then
                         Return -1
@@ -259,9 +259,9 @@ Partial Public Class frmH0322MH
                         End If
                     End If
                     '20191106 インボイス対応 -------------------------------------------------------------------------end
-                    If Me.mrsMeisai.Rows(Row).Cells(0).Style.BackColor = Color.Orange Then
-                        Call ChageRowColor(Row, Color.GreenYellow)
-                        gudtMeisai(Row + 1).intERR = 0
+                    If Me.mrsMeisai.Rows(intRow).Cells(0).Style.BackColor = Color.Orange Then
+                        Call ChageRowColor(intRow, Color.GreenYellow)
+                        gudtMeisai(intRow + 1).intERR = 0
                     End If
                 Else
                     SelectionActions.MoveToNextCell.Execute(Me.mrsMeisai)
