@@ -73,7 +73,7 @@ CREATE TABLE MAKER (                      -- maker master, only as gdtbMAKER (CD
   PRIMARY KEY (KAISYA, CD)
 ) DEFAULT CHARSET=utf8mb4;
 
-CREATE TABLE SYOHN (                      -- product master, clsSYOHN + own SQL in modH0322MH / frmH0322MH.7
+CREATE TABLE SYOHN (                      -- product master, clsSYOHN + own SQL in modH0322MH / frmH0322MH.ProductEntryAndSlipLoad
   KAISYA    INT           NOT NULL,       -- SQL; mintKAISYA
   TENPO     INT           NOT NULL,       -- SQL; mintTENPO (0 when store lock SNAME 999/40 = 1)
   CD        BIGINT        NOT NULL,       -- SQL; mlngCD (JAN, up to 13 digits)
